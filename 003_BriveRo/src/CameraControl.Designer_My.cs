@@ -6,4 +6,15 @@ using Microsoft.VisualBasic.MyServices.Internal;
 
 namespace BriveRo
 {
+    namespace My
+    {
+        // My.Application and My.Computer, which My/MyProject.cs creates on first use.
+        internal class MyApplication : Microsoft.VisualBasic.ApplicationServices.ApplicationBase
+        {
+        }
+
+        internal class MyComputer : Microsoft.VisualBasic.Devices.Computer
+        {
+        }
+    }
 }
