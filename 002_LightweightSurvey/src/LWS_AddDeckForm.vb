@@ -103,6 +103,17 @@ Public Class LWS_AddDeckForm
             End If
         Next
     End Sub
+    Private Sub ButtonScanLayer_Click(sender As Object, e As EventArgs)
+        ' The texts of the text dots on the chosen deck layer are taken as room names.
+        If _DeckLayer Is Nothing Then Exit Sub
+        Dim RoomNames As New List(Of String)
+        For Each o As RhinoObject In Doc.Objects.FindByLayer(_DeckLayer)
+            Dim Dot As Rhino.Geometry.TextDot = TryCast(o.Geometry, Rhino.Geometry.TextDot)
+            If Dot IsNot Nothing Then RoomNames.Add(Dot.Text)
+        Next
+        _DeckData.AddRooms(RoomNames.ToArray)
+        RefreshRoomList(_DeckData)
+    End Sub
 
 #End Region
 #Region "OK/Cancel"

@@ -86,7 +86,7 @@ Module LWS_Common
                 Try
                     Dim NewLayer As New Rhino.DocObjects.Layer()
                     NewLayer.ParentLayerId = LWSguid
-                    NewLayer.Name = DeckLayer.Name
+                    NewLayer.Name = LWS_DeckLayerData.GetDeckData(DeckLayer).DeckName
                     NewLayer.Color = DeckLayer.Color
                     doc.Layers.Add(NewLayer)
                 Catch ex As Exception

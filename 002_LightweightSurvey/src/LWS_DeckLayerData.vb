@@ -9,7 +9,7 @@ Imports LightweightSurvey.SelteRen
 ''' The GUID identifies this user data in saved documents; changing it means deck data already on
 ''' layers is no longer read back as this type.
 ''' </summary>
-<Runtime.InteropServices.Guid("D881EDEA-E218-4d2a-973A-C20ED28B2C12")>
+<System.Runtime.InteropServices.Guid("D881EDEA-E218-4d2a-973A-C20ED28B2C12")>
 Public Class LWS_DeckLayerData
     Inherits Rhino.DocObjects.Custom.UserData
     'Deck Means the layer should match the LWS deck standard and have a the deck 
@@ -188,14 +188,14 @@ Public Class LWS_DeckLayerData
 
     ''' <summary>
     ''' Each capture makes that deck the current layer and changes layer visibility, so the view is
-    ''' left on the last deck captured. Decks with no mass points under the layer name are skipped
+    ''' left on the last deck captured. Decks with no mass points under the deck's name are skipped
     ''' unless IncludeEmptyDecks is True. Bitmaps take the active viewport size.
     ''' </summary>
     Public Shared Function GetDecksCaptures(doc As RhinoDoc, ByVal IncludeEmptyDecks As Boolean) As List(Of Bitmap)
         Dim list As New List(Of Bitmap)
         For Each layer As Layer In GetDecks(doc)
             If IncludeEmptyDecks = False Then
-                If MassPointData.GetExistingMassPoints(doc, Nothing, layer.Name).Count = 0 Then Continue For
+                If MassPointData.GetExistingMassPoints(doc, Nothing, GetDeckData(layer).DeckName).Count = 0 Then Continue For
             End If
             UpdateDisplayFromDeck(layer, doc)
             Dim view As Display.RhinoView = doc.Views.ActiveView

@@ -43,7 +43,7 @@ Public Class LWS_EditMassPoint
         Dim MPPoint As Point = Nothing
         Dim MPData As MassPointData = Nothing
 
-        If MassPointData.CheckMassPoint(MassPointObj, MPPoint, MPData) = LWS_Common.TrueFalseCancel.False Then
+        If MassPointData.CheckMassPoint(MassPointObj, MPPoint, MPData) = MassPointData.MassPointStatus.Error Then
             RhinoApp.WriteLine("LWS_EditMassPoint cancelled: Not a valid MassPoint")
             Return Result.Failure
         End If

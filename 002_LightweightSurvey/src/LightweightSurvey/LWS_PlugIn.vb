@@ -88,6 +88,11 @@ Namespace LightweightSurvey
             AddHandler Rhino.RhinoDoc.NewDocument, AddressOf NewDocument
         End Sub
 
+        Protected Overrides Sub OptionsDialogPages(pages As List(Of Rhino.UI.OptionsDialogPage))
+            ' The host's Options dialog shows the plug-in's options page.
+            pages.Add(New LWSOptionsPage())
+        End Sub
+
         ''' <summary>
         ''' Removes the selection handlers that OpenLWSDocument added. RemoveHandler on a handler
         ''' that was never added does nothing.
@@ -173,7 +178,7 @@ Namespace LightweightSurvey
 
     End Class
 
-    <Runtime.InteropServices.Guid("8e49c6f1-f7eb-4982-995d-b1d7be135b18")>
+    <System.Runtime.InteropServices.Guid("8e49c6f1-f7eb-4982-995d-b1d7be135b18")>
     Public Class LWS_ShowAnnotations
         Inherits SelteRenCommand
         Public Overrides ReadOnly Property EnglishName As String
@@ -209,7 +214,7 @@ Namespace LightweightSurvey
         End Function
     End Class
 
-    <Runtime.InteropServices.Guid("f8f54edf-37e7-4e98-8235-26d6dfc31326")>
+    <System.Runtime.InteropServices.Guid("f8f54edf-37e7-4e98-8235-26d6dfc31326")>
     Public Class LWS_VisualReport
         Inherits SelteRenCommand
         Public Overrides ReadOnly Property EnglishName As String

@@ -8,17 +8,33 @@ Namespace SelteRen
 
 
     ''' <summary>
-    ''' Each plug-in subclasses this to supply its trade name, changelog file name, licence status
-    ''' text and command name.
+    ''' Each plug-in subclasses this to supply its command name. The trade name, changelog file name
+    ''' and licence status come from the plug-in (Selteren_PluginAbstractClass).
     ''' </summary>
-    Public MustInherit Class Command_About
+    Public MustInherit Class SelteRen_Command_Template_About
         Inherits Command
 
-        Private Shared _instance As Command_About
+        Private Shared _instance As SelteRen_Command_Template_About
 
-        Public MustOverride ReadOnly Property PluginCommercialName() As String
-        Public MustOverride ReadOnly Property PluginChangelogName() As String
-        Public MustOverride ReadOnly Property PluginLicenseStatus() As String
+        Public ReadOnly Property PluginCommercialName() As String
+            Get
+                Return CType(Me.PlugIn, Selteren_PluginAbstractClass).ProductCommercialName
+            End Get
+        End Property
+        Public ReadOnly Property PluginChangelogName() As String
+            Get
+                Return CType(Me.PlugIn, Selteren_PluginAbstractClass).ChangelogFileName
+            End Get
+        End Property
+        ''' <summary>
+        ''' The outcome of the licence check made at load; "Not checked" when none has run.
+        ''' </summary>
+        Public ReadOnly Property PluginLicenseStatus() As String
+            Get
+                Dim status As SelterenLicenseStatus = CType(Me.PlugIn, Selteren_PluginAbstractClass).LicenseStatus
+                Return If(status Is Nothing, "Not checked", status.ToString())
+            End Get
+        End Property
         Public MustOverride Overrides ReadOnly Property EnglishName() As String
 
         Public Sub New()
@@ -26,7 +42,7 @@ Namespace SelteRen
             _instance = Me
         End Sub
 
-        Public Shared ReadOnly Property Instance() As Command_About
+        Public Shared ReadOnly Property Instance() As SelteRen_Command_Template_About
             Get
                 Return _instance
             End Get
