@@ -11,7 +11,10 @@ results=$(mktemp -d)
 status=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  xvfb-run -a mono "$runner" "$dll" -parallel none -noappdomain -xml "$results/$name.xml" || status=1
+  # Each test assembly runs in an app domain of its own, as a plug-in runs in a host that has no managed entry
+  # assembly; a fresh HOME keeps the settings the tests write out of the user's own.
+  mkdir -p "$results/home"
+  HOME="$results/home" xvfb-run -a mono "$runner" "$dll" -parallel none -noshadow -xml "$results/$name.xml" || status=1
 done
 python3 - "$results" <<'PY'
 import glob, sys, xml.etree.ElementTree as ET

@@ -55,14 +55,17 @@ Namespace SelteRen
             Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo(activeLanguageId)
 
             Dim SqlLicenseServer As New SelteRen_SqlConnexion("SelteRen_License", "licensing.example", "app_user", "<DB_PASSWORD>")
-            Dim infoText As String = My.Application.Info.AssemblyName & "  -  v" & My.Application.Info.Version.ToString() & vbNewLine & vbNewLine
+            ' The plug-in's own assembly: My.Application.Info would describe the host program's
+            ' assembly whenever the host is itself a .NET program.
+            Dim PluginInfo As New Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(Me.PlugIn.Assembly)
+            Dim infoText As String = PluginInfo.AssemblyName & "  -  v" & PluginInfo.Version.ToString() & vbNewLine & vbNewLine
             infoText &= "Commercial Name:  " & Me.PluginCommercialName & vbNewLine
             infoText &= "Update Status:  " & SelteRen_License.LookForUpdates(SqlLicenseServer, Me.PluginCommercialName, Me.PlugIn.Id) & vbNewLine
-            infoText &= "Editor:         " & My.Application.Info.Trademark & vbNewLine
-            infoText &= "Copyright:      " & My.Application.Info.Copyright & vbNewLine & vbNewLine
+            infoText &= "Editor:         " & PluginInfo.Trademark & vbNewLine
+            infoText &= "Copyright:      " & PluginInfo.Copyright & vbNewLine & vbNewLine
             infoText &= "License status: " & Me.PluginLicenseStatus & vbNewLine
             infoText &= "Computer ID:    " & Selteren_WebAndCryptography.GetComputerUniqueID() & vbNewLine & vbNewLine
-            Dim CHANGELOGPath As String = IO.Path.Combine(My.Application.Info.DirectoryPath, Me.PluginChangelogName)
+            Dim CHANGELOGPath As String = IO.Path.Combine(PluginInfo.DirectoryPath, Me.PluginChangelogName)
             ' With no changelog name or no file, no CHANGELOG line is written at all.
             If Not String.IsNullOrEmpty(Me.PluginChangelogName) AndAlso IO.File.Exists(CHANGELOGPath) Then
                 Try

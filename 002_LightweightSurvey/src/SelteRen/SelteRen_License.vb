@@ -83,7 +83,7 @@ Namespace SelteRen
                 Dim latest As Object = Query(Sql, "SELECT LatestVersion FROM Products WHERE ProductID = @ProductID AND CommercialName = @CommercialName",
                                              New SqlParameter("@ProductID", ProductId), New SqlParameter("@CommercialName", ProductCommercialName))
                 If latest Is Nothing OrElse IsDBNull(latest) Then Return ProductCommercialName & " is unknown to the SelteRen licence server."
-                If New Version(latest.ToString()) > My.Application.Info.Version Then Return "Version " & latest.ToString() & " of " & ProductCommercialName & " is available."
+                If New Version(latest.ToString()) > System.Reflection.Assembly.GetExecutingAssembly().GetName().Version Then Return "Version " & latest.ToString() & " of " & ProductCommercialName & " is available."
                 Return ProductCommercialName & " is up to date."
             Catch ex As Exception
                 Return "Unable to check for updates, " & ex.Message
