@@ -75,7 +75,7 @@ Module LWS_Common
 
         'Mass Points Layer
         lIndex = doc.Layers.FindByFullPath("Mass Points", RhinoMath.UnsetIntIndex)
-        If lIndex = -1 Then
+        If lIndex < 0 Then
             lIndex = doc.Layers.Add("Mass Points", Color.Black)
         End If
         MassPointLayer = doc.Layers(lIndex)

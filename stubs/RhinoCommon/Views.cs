@@ -27,9 +27,13 @@ namespace Rhino.Display
         /// <summary>What the last frame (and any dynamic drawing since) drew, in call order.</summary>
         public List<DrawnItem> DrawnItems { get; } = new List<DrawnItem>();
 
+        bool drawing;
+        /// <summary>A redraw asked for while a frame is drawn (by a conduit) is that frame: the host only queues it.</summary>
         public void Redraw()
         {
-            if (Document.Views.RedrawEnabled) DisplayConduit.DrawFrame(Document, this);
+            if (!Document.Views.RedrawEnabled || drawing) return;
+            drawing = true;
+            try { DisplayConduit.DrawFrame(Document, this); } finally { drawing = false; }
         }
     }
 

@@ -127,7 +127,7 @@ Namespace LightweightSurvey
             ScanDocExistingValues(e.Document)
             Dim DeckPA = TryCast(Rhino.UI.Panels.GetPanel(LWS_DeckSelectionPanel.ID, e.Document), LWS_DeckSelectionPanel)
             If DeckPA IsNot Nothing Then
-                DeckPA.RefreshDisplay()
+                DeckPA.Doc = e.Document
             End If
             Dim RP = TryCast(Rhino.UI.Panels.GetPanel(LWS_ResultPanel.ID, e.Document), LWS_ResultPanel)
             If RP IsNot Nothing Then
