@@ -235,7 +235,7 @@ Public Class LWS_MagicToolBarPanel
         Rhino.UI.Panels.OpenPanel(LWS_ResultPanel.ID)
         ' Passing Nothing empties the selected mass point panel to match the cleared selection.
         TryCast(Rhino.UI.Panels.GetPanel(LWS_SelectedMPPanel.ID, Doc), LWS_SelectedMPPanel).UpdateDisplayFromMassPoint(Nothing, Doc)
-        SendKeys.SendWait("{ESCAPE}")
+        SendKeys.SendWait("{ESC}")
     End Sub
 
     Private Sub PictureBoxEditMassPoint_Click(sender As Object, e As EventArgs) Handles PictureBoxEditMassPoint.Click

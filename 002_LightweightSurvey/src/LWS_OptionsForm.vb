@@ -50,7 +50,7 @@ Public Class LWS_OptionsForm
 
         'Call the update command on the MagicToolbar
         Dim t As LWS_MagicToolBarPanel = TryCast(Rhino.UI.Panels.GetPanel(LWS_MagicToolBarPanel.ID, _doc), LWS_MagicToolBarPanel)
-        t.ButtonsStatusUpdate()
+        If t IsNot Nothing Then t.ButtonsStatusUpdate()
 
         'first refresh throughtout the complete file
         RhinoApp.Write("Refreshing display and results... ")

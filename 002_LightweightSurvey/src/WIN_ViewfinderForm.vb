@@ -36,7 +36,11 @@ Public Class WIN_ViewfinderForm
     Private Sub ViewfinderForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' WS_EX_TRANSPARENT lets mouse input pass through the overlay to the window beneath. Load
         ' runs once the handle exists.
-        SetWindowLong(Me.Handle, GWL_EXSTYLE, GetWindowLong(Me.Handle, GWL_EXSTYLE) Or WS_EX_TRANSPARENT)
+        Try
+            SetWindowLong(Me.Handle, GWL_EXSTYLE, GetWindowLong(Me.Handle, GWL_EXSTYLE) Or WS_EX_TRANSPARENT)
+        Catch ex As EntryPointNotFoundException
+            ' Off Windows, user32 has no SetWindowLong: the overlay is then not click-through (the OK helper hides it before clicking).
+        End Try
     End Sub
 
     Private Sub Form_Onpaint(sender As Object, e As EventArgs) Handles Me.Paint

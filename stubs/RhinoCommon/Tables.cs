@@ -24,10 +24,12 @@ namespace Rhino.DocObjects.Tables
         public Layer CurrentLayer => Items.Count == 0 ? null : Items[current];
         public int CurrentLayerIndex => current;
 
+        /// <summary>The current layer is never hidden: a hidden layer made current is shown.</summary>
         public bool SetCurrentLayerIndex(int layerIndex, bool quiet)
         {
             if (layerIndex < 0 || layerIndex >= Items.Count || Items[layerIndex].IsDeleted) return false;
             current = layerIndex;
+            Items[layerIndex].IsVisible = true;
             return true;
         }
 

@@ -145,6 +145,8 @@ Public Class LWS_ImportJpgDocument
             While Not isvalid
                 If RhinoGet.GetString("Layer Name: ", True, layername) = Commands.Result.Success Then
                     isvalid = Rhino.DocObjects.Layer.IsValidName(layername)
+                Else ' A cancelled name ends the cutting, as a cancelled rectangle does.
+                    Exit Do
                 End If
             End While
             ' An existing layer with that name is reused; otherwise a black layer is added.
