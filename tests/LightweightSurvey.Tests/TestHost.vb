@@ -116,4 +116,5 @@ Public Module TestHost
             Threading.Thread.Sleep(10)
         End While
     End Sub
+
 End Module
