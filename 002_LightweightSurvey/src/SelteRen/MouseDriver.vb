@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 Namespace SelteRen
     ''' <summary>
     ''' Moves the cursor and sends clicks and drags on the X display: moves through Cursor.Position,

@@ -1,7 +1,5 @@
-Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Globalization
-Imports System.Windows.Forms
 Imports Rhino
 Imports Rhino.DocObjects
 
