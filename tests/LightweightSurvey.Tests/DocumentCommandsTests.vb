@@ -12,7 +12,6 @@ Public Class DocumentCommandsTests
         s.SetColor("LWS_Setting_MissingMassColor", Color.FromArgb(128, 255, 128))
         AddDeck(doc, "Deck A", New Point3d(10, 5, 3), "Galley")
         LWS_DeckLayerData.GetDeckData(AddDeck(doc, "Deck B", New Point3d(0, 0, 6), "Mess")).DeckName = "Upper" ' as the deck form may
-        LWS_RefreshCommand.FixDocument(doc, False) ' the sublayers, made first as by the add command
         AddMassPoint(doc, "Deck A", "Masses en Trop", 1, "Pump", "Galley", 12.5D, 2D, New Point3d(11, 7, 3))
         AddMassPoint(doc, "Deck A", "Masses Manquantes", -1, "Tank", "Galley", 10D, 1D, New Point3d(14, 7, 3))
         AddMassPoint(doc, "Upper", "Masses en Trop", 1, "Seat", "Mess", 5D, 1D, New Point3d(2, 2, 6))

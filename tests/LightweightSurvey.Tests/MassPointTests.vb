@@ -43,7 +43,6 @@ Public Class MassPointTests
             Rhino.UI.Panels.OpenPanel(id)
         Next
         AddDeck(doc, "Deck A", New Point3d(0, 0, 3), "Galley")
-        LWS_RefreshCommand.FixDocument(doc, False)
         AddMassPoint(doc, "Deck A", "Masses en Trop", 1, "Seat", "Galley", 12.5D, 1D, New Point3d(5, 5, 3))
         doc.Save()
         doc.Dispose()

@@ -10,7 +10,6 @@ Public Class ReportTests
         Dim doc = NewDoc("ship.3dm")
         AddDeck(doc, "Deck A", New Point3d(0, 0, 0), "Galley")
         AddDeck(doc, "Deck B", New Point3d(0, 0, 3000), "Mess")
-        Run("-LWS_Refresh")
         Dim obj = AddMassPoint(doc, "Deck A", "Masses en Trop", 1, "Pump", "Galley", 12.5D, 2D, New Point3d(1, 2, 0))
         PicDir = MassPointData.GetModelPictureDirectory(doc)
         Directory.CreateDirectory(PicDir)

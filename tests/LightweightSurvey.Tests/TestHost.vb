@@ -50,6 +50,7 @@ Public Module TestHost
     Public Function AddMassPoint(doc As RhinoDoc, deck As String, typeName As String, multiplier As Short, name As String, room As String, mass As Decimal, qty As Decimal, location As Point3d) As Rhino.DocObjects.RhinoObject
         Dim data As New MassPointData(deck) With {.Name = name, .RoomName = room, .Qty = qty, .LocalMassValue = mass,
             .MPType = New LWS_TypeList.MasspointType With {.Name = typeName, .Multiplier = multiplier}}
+        LWS_RefreshCommand.FixDocument(doc, False) ' the mass point sublayers, made first as by the add command
         Return MassPointData.AddMassPointObject(doc, data, location, LWS_DeckLayerData.GetLayerDataFromDeckName(doc, deck).MassPointLayerIndex(doc))
     End Function
 
