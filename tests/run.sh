@@ -9,11 +9,11 @@ packages=${NUGET_PACKAGES:-$(dotnet nuget locals global-packages --list | sed 's
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 results=$(mktemp -d)
 status=0
+mkdir -p "$results/home"
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   # Each test assembly runs in an app domain of its own, as a plug-in runs in a host that has no managed entry
   # assembly; a fresh HOME keeps the settings the tests write out of the user's own.
-  mkdir -p "$results/home"
   HOME="$results/home" xvfb-run -a mono "$runner" "$dll" -parallel none -noshadow -xml "$results/$name.xml" || status=1
 done
 python3 - "$results" <<'PY'

@@ -9,7 +9,7 @@ Imports LightweightSurvey.SelteRen
 ''' The GUID identifies this user data in saved documents; changing it means deck data already on
 ''' layers is no longer read back as this type.
 ''' </summary>
-<System.Runtime.InteropServices.Guid("D881EDEA-E218-4d2a-973A-C20ED28B2C12")>
+<Runtime.InteropServices.Guid("D881EDEA-E218-4d2a-973A-C20ED28B2C12")>
 Public Class LWS_DeckLayerData
     Inherits Rhino.DocObjects.Custom.UserData
     'Deck Means the layer should match the LWS deck standard and have a the deck 

@@ -5,7 +5,7 @@ using System.Linq;
 
 namespace Rhino.Commands
 {
-    public enum Result { Success = 0, Cancel = 1, Nothing = 2, Failure = 3, UnknownCommand = 4 }
+    public enum Result { Success = 0, Cancel = 1, Nothing = 2, Failure = 3 }
 
     public enum RunMode { Interactive = 0, Scripted = 1 }
 
@@ -13,8 +13,6 @@ namespace Rhino.Commands
     {
         // The host's command list: the built-in commands and those of the registered plug-ins.
         private static readonly List<Command> commands = new List<Command> { new OptionsCommand(), new SaveCommand(), new OpenCommand() };
-
-        protected Command() { }
 
         public abstract string EnglishName { get; }
         public string LocalName => EnglishName;

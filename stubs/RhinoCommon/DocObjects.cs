@@ -11,26 +11,19 @@ namespace Rhino.DocObjects
     [Flags]
     public enum ObjectType { None = 0, Point = 1, Curve = 4, Brep = 16, TextDot = 8192, Extrusion = 1073741824 }
 
-    public enum ObjectColorSource { ColorFromLayer = 0, ColorFromObject = 1, ColorFromMaterial = 2, ColorFromParent = 3 }
+    public enum ObjectColorSource { ColorFromLayer = 0, ColorFromObject = 1 }
 
-    public enum ActiveSpace { None = 0, ModelSpace = 1, PageSpace = 2 }
+    public enum ActiveSpace { None = 0, ModelSpace = 1 }
 
+    // The plug-in's handlers read nothing from these arguments.
     public class RhinoObjectSelectionEventArgs : EventArgs
     {
-        internal RhinoObjectSelectionEventArgs(RhinoDoc doc, RhinoObject[] objects, bool selected)
-        {
-            Document = doc; RhinoObjects = objects; Selected = selected;
-        }
-        public RhinoDoc Document { get; }
-        public RhinoObject[] RhinoObjects { get; }
-        public bool Selected { get; }
+        internal RhinoObjectSelectionEventArgs() { }
     }
 
     public class RhinoDeselectAllObjectsEventArgs : EventArgs
     {
-        internal RhinoDeselectAllObjectsEventArgs(RhinoDoc doc, int count) { Document = doc; ObjectCount = count; }
-        public RhinoDoc Document { get; }
-        public int ObjectCount { get; }
+        internal RhinoDeselectAllObjectsEventArgs() { }
     }
 
     public class ObjectAttributes
@@ -50,15 +43,14 @@ namespace Rhino.DocObjects
     {
         private int selected; // 0 not selected, 1 selected, 2 selected persistently
 
-        internal RhinoObject(RhinoDoc doc, GeometryBase geometry, ObjectAttributes attributes)
+        internal RhinoObject(GeometryBase geometry, ObjectAttributes attributes)
         {
-            Document = doc; Geometry = geometry; Attributes = attributes; Id = Guid.NewGuid();
+            Geometry = geometry; Attributes = attributes; Id = Guid.NewGuid();
         }
 
-        public RhinoDoc Document { get; }
         public Guid Id { get; internal set; }
-        public ObjectAttributes Attributes { get; set; }
-        public GeometryBase Geometry { get; internal set; }
+        public ObjectAttributes Attributes { get; }
+        public GeometryBase Geometry { get; }
         public ObjectType ObjectType => Geometry?.ObjectType ?? ObjectType.None;
         public bool IsDeleted { get; internal set; }
 
@@ -76,7 +68,7 @@ namespace Rhino.DocObjects
             int state = on ? (persistent ? 2 : 1) : 0;
             bool changed = (selected > 0) != on;
             selected = state;
-            if (changed) RhinoDoc.OnSelect(Document, new[] { this }, on);
+            if (changed) RhinoDoc.OnSelect(on);
             return true;
         }
 
@@ -93,8 +85,6 @@ namespace Rhino.DocObjects
     public class Layer
     {
         internal Rhino.DocObjects.Tables.LayerTable Table;
-
-        public Layer() { }
 
         public Guid Id { get; internal set; } = Guid.NewGuid();
         public Guid ParentLayerId { get; set; }

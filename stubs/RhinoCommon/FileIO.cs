@@ -27,32 +27,24 @@ namespace Rhino.Collections
 {
     /// <summary>
     /// Keyed values that user data writes itself with. Values keep their type through an archive: string, float,
-    /// double, short, int, bool, Guid and string lists (read back as a List(Of String)).
+    /// double, short and string lists (read back as a List(Of String)).
     /// </summary>
     public class ArchivableDictionary
     {
         private readonly Dictionary<string, object> items = new Dictionary<string, object>();
 
-        public ArchivableDictionary() : this(1, "") { }
         public ArchivableDictionary(int version, string name) { Version = version; Name = name ?? ""; }
 
         public int Version { get; }
         public string Name { get; }
-        public int Count => items.Count;
-        public IEnumerable<string> Keys => items.Keys;
-
         public object this[string key] => items.TryGetValue(key, out var v) ? v : null;
 
         public bool ContainsKey(string key) => items.ContainsKey(key);
-        public bool Remove(string key) => items.Remove(key);
 
         public bool Set(string key, string val) { items[key] = val; return true; }
         public bool Set(string key, float val) { items[key] = val; return true; }
         public bool Set(string key, double val) { items[key] = val; return true; }
         public bool Set(string key, short val) { items[key] = val; return true; }
-        public bool Set(string key, int val) { items[key] = val; return true; }
-        public bool Set(string key, bool val) { items[key] = val; return true; }
-        public bool Set(string key, Guid val) { items[key] = val; return true; }
         public bool Set(string key, IEnumerable<string> val) { items[key] = val == null ? new List<string>() : val.ToList(); return true; }
 
         // Archive layout: version, name, count, then for each entry its key, a type tag and the value.
@@ -70,9 +62,6 @@ namespace Rhino.Collections
                     case float f: w.Write("float"); w.Write(f); break;
                     case double d: w.Write("double"); w.Write(d); break;
                     case short h: w.Write("short"); w.Write(h); break;
-                    case int i: w.Write("int"); w.Write(i); break;
-                    case bool b: w.Write("bool"); w.Write(b); break;
-                    case Guid g: w.Write("guid"); w.Write(g.ToString()); break;
                     case List<string> l: w.Write("strings"); w.Write(l.Count); foreach (var s in l) w.Write(s ?? ""); break;
                     default: w.Write("null"); break;
                 }
@@ -92,9 +81,6 @@ namespace Rhino.Collections
                     case "float": d.items[key] = r.ReadSingle(); break;
                     case "double": d.items[key] = r.ReadDouble(); break;
                     case "short": d.items[key] = r.ReadInt16(); break;
-                    case "int": d.items[key] = r.ReadInt32(); break;
-                    case "bool": d.items[key] = r.ReadBoolean(); break;
-                    case "guid": d.items[key] = new Guid(r.ReadString()); break;
                     case "strings":
                         var l = new List<string>();
                         for (int c = r.ReadInt32(); c > 0; c--) l.Add(r.ReadString());

@@ -64,13 +64,11 @@ namespace Rhino.Geometry
             Origin = origin;
             XAxis = xDirection.Unit();
             YAxis = (yDirection + XAxis * -(yDirection * XAxis)).Unit();
-            ZAxis = Vector3d.Cross(XAxis, YAxis);
         }
         public static Plane WorldXY => new Plane(new Point3d(0, 0, 0), new Vector3d(1, 0, 0), new Vector3d(0, 1, 0));
         public Point3d Origin { get; set; }
         public Vector3d XAxis { get; set; }
         public Vector3d YAxis { get; set; }
-        public Vector3d ZAxis { get; set; }
         internal Point3d PointAt(double u, double v) => Origin + XAxis * u + YAxis * v;
     }
 

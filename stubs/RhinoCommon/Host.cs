@@ -49,8 +49,7 @@ namespace Rhino
         public void SetBool(string key, bool value) => Set(key, value.ToString(Inv));
 
         /// <summary>A value stored as a number with decimals (e.g. by SetDouble) is rounded.</summary>
-        public int GetInteger(string key, int defaultValue) =>
-            TryGet(key, out var s) && double.TryParse(s, NumberStyles.Float, Inv, out var d) ? (int)Math.Round(d) : defaultValue;
+        public int GetInteger(string key, int defaultValue) => (int)Math.Round(GetDouble(key, defaultValue));
         public void SetInteger(string key, int value) => Set(key, value.ToString(Inv));
 
         public double GetDouble(string key, double defaultValue) =>
@@ -147,7 +146,7 @@ namespace Rhino
                     };
                     var geometry = GeometryBase.ReadGeometry(r);
                     ReadUserData(r, geometry.UserData);
-                    doc.Objects.AddAsRead(new RhinoObject(doc, geometry, attrs) { Id = id });
+                    doc.Objects.AddAsRead(new RhinoObject(geometry, attrs) { Id = id });
                 }
             }
         }

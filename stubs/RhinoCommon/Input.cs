@@ -9,7 +9,7 @@ using Rhino.Geometry;
 
 namespace Rhino.Input
 {
-    public enum GetResult { NoResult = 0, Cancel = 1, Nothing = 2, Option = 3, Number = 4, Point = 7, Object = 12, String = 13 }
+    public enum GetResult { Cancel = 1, Nothing = 2, Option = 3, Point = 7, Object = 12 }
 
     /// <summary>
     /// The command line: each prompt prints its text to Console.Out and reads one line from Console.In (read anew at
@@ -170,13 +170,11 @@ namespace Rhino.Input.Custom
     {
         private Point3d point = Point3d.Unset;
 
-        public GetPoint() { }
-
         /// <summary>Raised once with the point typed, before Get returns it.</summary>
         public event EventHandler<GetPointDrawEventArgs> DynamicDraw;
 
-        public Point3d BasePoint { get; private set; } = Point3d.Unset;
-        public void SetBasePoint(Point3d basePoint, bool showDistanceInStatusBar) { BasePoint = basePoint; }
+        /// <summary>The command line draws no rubber band from the base point: nothing to keep.</summary>
+        public void SetBasePoint(Point3d basePoint, bool showDistanceInStatusBar) { }
 
         public GetResult Get()
         {
@@ -203,8 +201,6 @@ namespace Rhino.Input.Custom
         private readonly List<ObjRef> picked = new List<ObjRef>();
         private bool preSelect;
 
-        public GetObject() { }
-
         public bool SubObjectSelect { get; set; } = true;
         public int ObjectCount => picked.Count;
         public ObjRef Object(int index) => picked[index];
@@ -213,7 +209,14 @@ namespace Rhino.Input.Custom
 
         public virtual bool CustomGeometryFilter(RhinoObject rhObject, GeometryBase geometry, ComponentIndex componentIndex) => true;
 
-        private bool Accepts(RhinoObject o) => o != null && CustomGeometryFilter(o, o.Geometry, default(ComponentIndex));
+        /// <summary>Picks the distinct candidates that pass the filter (at most max); false when fewer than minimum or none.</summary>
+        private bool Pick(IEnumerable<RhinoObject> candidates, int minimum, int max)
+        {
+            var objs = candidates.Where(o => o != null && CustomGeometryFilter(o, o.Geometry, default(ComponentIndex))).Distinct().Take(max).ToList();
+            if (objs.Count == 0 || objs.Count < minimum) return false;
+            picked.AddRange(objs.Select(o => new ObjRef(o)));
+            return true;
+        }
 
         public GetResult Get() => GetMultiple(1, 1);
 
@@ -223,27 +226,15 @@ namespace Rhino.Input.Custom
             var doc = RhinoDoc.ActiveDoc;
             if (doc == null) return Done(GetResult.Cancel);
             int max = maximumNumber <= 0 ? int.MaxValue : maximumNumber;
-            if (preSelect)
-            {
-                var pre = doc.Objects.GetSelectedObjects(false, false).Where(Accepts).Take(max).ToList();
-                if (pre.Count > 0 && pre.Count >= minimumNumber)
-                {
-                    picked.AddRange(pre.Select(o => new ObjRef(o)));
-                    return Done(GetResult.Object);
-                }
-            }
+            if (preSelect && Pick(doc.Objects.GetSelectedObjects(false, false), minimumNumber, max)) return Done(GetResult.Object);
             while (true)
             {
                 string line = CommandLine.Ask(Prompt, null);
                 if (line == null) return Done(GetResult.Cancel);
-                var objs = line.Split(new[] { ' ', ',', ';' }, StringSplitOptions.RemoveEmptyEntries)
-                    .Select(s => Guid.TryParse(s, out var g) ? doc.Objects.Find(g) : null).Where(Accepts).Distinct().Take(max).ToList();
                 if (line.Length == 0 && minimumNumber <= 0) return Done(GetResult.Nothing);
-                if (objs.Count > 0 && objs.Count >= minimumNumber)
-                {
-                    picked.AddRange(objs.Select(o => new ObjRef(o)));
-                    return Done(GetResult.Object);
-                }
+                var objs = line.Split(new[] { ' ', ',', ';' }, StringSplitOptions.RemoveEmptyEntries)
+                    .Select(s => Guid.TryParse(s, out var g) ? doc.Objects.Find(g) : null);
+                if (Pick(objs, minimumNumber, max)) return Done(GetResult.Object);
                 Console.Out.WriteLine("Type the ids of " + (minimumNumber > 1 ? minimumNumber + " or more objects" : "an object") + " that can be picked here.");
             }
         }
@@ -267,10 +258,6 @@ namespace Rhino.Input.Custom
     public class GetOption : GetBaseClass
     {
         private readonly List<KeyValuePair<string, OptionToggle>> toggles = new List<KeyValuePair<string, OptionToggle>>();
-
-        public GetOption() { }
-
-        public int OptionIndex { get; private set; }
 
         public int AddOptionToggle(string englishName, ref OptionToggle toggleValue)
         {
@@ -296,7 +283,6 @@ namespace Rhino.Input.Custom
                     else if (v.Equals(t.OnValue, StringComparison.OrdinalIgnoreCase) || v.Equals("true", StringComparison.OrdinalIgnoreCase)) t.CurrentValue = true;
                     else if (v.Equals(t.OffValue, StringComparison.OrdinalIgnoreCase) || v.Equals("false", StringComparison.OrdinalIgnoreCase)) t.CurrentValue = false;
                     else { Console.Out.WriteLine("Unknown value " + v + "."); continue; }
-                    OptionIndex = i + 1;
                     return Done(GetResult.Option);
                 }
                 Console.Out.WriteLine("Unknown option " + parts[0] + ".");

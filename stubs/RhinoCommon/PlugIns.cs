@@ -8,9 +8,9 @@ using Rhino.Commands;
 
 namespace Rhino.PlugIns
 {
-    public enum PlugInLoadTime { Disabled = 0, AtStartup = 1, WhenNeeded = 2, WhenNeededIgnoreDockingBars = 6 }
+    public enum PlugInLoadTime { WhenNeeded = 2, WhenNeededIgnoreDockingBars = 6 }
 
-    public enum LoadReturnCode { Success = 1, ErrorShowDialog = 0, ErrorNoDialog = -1 }
+    public enum LoadReturnCode { Success = 1, ErrorNoDialog = -1 }
 
     public abstract class PlugIn
     {
@@ -39,7 +39,6 @@ namespace Rhino.PlugIns
             }
         }
 
-        public string Name => Assembly.GetName().Name;
         public string Version => Assembly.GetName().Version.ToString();
         public Assembly Assembly => GetType().Assembly;
         public PersistentSettings Settings => settings ?? (settings = new PersistentSettings(Id.ToString()));

@@ -7,31 +7,17 @@ using Rhino.DocObjects.Tables;
 
 namespace Rhino
 {
-    public enum UnitSystem { None = 0, Microns = 1, Millimeters = 2, Centimeters = 3, Meters = 4, Kilometers = 5, Inches = 8, Feet = 9 }
+    public enum UnitSystem { Millimeters = 2, Meters = 4 }
 
     public static class RhinoMath
     {
         public const int UnsetIntIndex = int.MinValue + 1;
 
-        /// <summary>The factor that turns a length in "from" units into "to" units (1 when either has no size).</summary>
+        /// <summary>The factor that turns a length in "from" units into "to" units.</summary>
         public static double UnitScale(UnitSystem from, UnitSystem to)
         {
-            double m(UnitSystem u)
-            {
-                switch (u)
-                {
-                    case UnitSystem.Microns: return 1e-6;
-                    case UnitSystem.Millimeters: return 1e-3;
-                    case UnitSystem.Centimeters: return 1e-2;
-                    case UnitSystem.Meters: return 1;
-                    case UnitSystem.Kilometers: return 1e3;
-                    case UnitSystem.Inches: return 0.0254;
-                    case UnitSystem.Feet: return 0.3048;
-                    default: return 0;
-                }
-            }
-            double a = m(from), b = m(to);
-            return a == 0 || b == 0 ? 1 : a / b;
+            double m(UnitSystem u) => u == UnitSystem.Meters ? 1 : 1e-3;
+            return m(from) / m(to);
         }
     }
 
@@ -43,8 +29,7 @@ namespace Rhino
 
     public class DocumentOpenEventArgs : DocumentEventArgs
     {
-        internal DocumentOpenEventArgs(RhinoDoc doc, string fileName) : base(doc) { FileName = fileName; }
-        public string FileName { get; }
+        internal DocumentOpenEventArgs(RhinoDoc doc) : base(doc) { }
     }
 
     /// <summary>
@@ -64,7 +49,7 @@ namespace Rhino
 
         private RhinoDoc()
         {
-            Layers = new LayerTable(this);
+            Layers = new LayerTable();
             Objects = new ObjectTable(this);
             Views = new ViewTable(this);
         }
@@ -73,7 +58,7 @@ namespace Rhino
         public string Name { get; private set; } = "";
         /// <summary>Full path of the file; null for an unsaved document.</summary>
         public string Path { get; private set; }
-        public UnitSystem ModelUnitSystem { get; set; } = UnitSystem.Millimeters;
+        public UnitSystem ModelUnitSystem { get; internal set; } = UnitSystem.Millimeters;
         public LayerTable Layers { get; }
         public ObjectTable Objects { get; }
         public ViewTable Views { get; }
@@ -111,7 +96,7 @@ namespace Rhino
             var doc = new RhinoDoc { Path = full, Name = System.IO.Path.GetFileName(full) };
             DocumentFile.Read(doc, full);
             ActiveDoc = doc;
-            Raise(EndOpenDocument, new DocumentOpenEventArgs(doc, full));
+            Raise(EndOpenDocument, new DocumentOpenEventArgs(doc));
             return doc;
         }
 
@@ -135,14 +120,10 @@ namespace Rhino
             ActiveDoc = null;
         }
 
-        internal static void OnSelect(RhinoDoc doc, RhinoObject[] objs, bool selected)
-        {
-            var e = new RhinoObjectSelectionEventArgs(doc, objs, selected);
-            Raise(selected ? SelectObjects : DeselectObjects, e);
-        }
+        internal static void OnSelect(bool selected) =>
+            Raise(selected ? SelectObjects : DeselectObjects, new RhinoObjectSelectionEventArgs());
 
-        internal static void OnDeselectAll(RhinoDoc doc, int count) =>
-            Raise(DeselectAllObjects, new RhinoDeselectAllObjectsEventArgs(doc, count));
+        internal static void OnDeselectAll() => Raise(DeselectAllObjects, new RhinoDeselectAllObjectsEventArgs());
 
         // A delegate is immutable, so handlers added or removed inside a handler take effect at the next event.
         // An exception in a handler is reported on the command line, as the host does, and the others still run.

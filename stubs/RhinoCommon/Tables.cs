@@ -10,11 +10,10 @@ namespace Rhino.DocObjects.Tables
 {
     public class LayerTable : IEnumerable<Layer>
     {
-        private readonly RhinoDoc doc;
         internal readonly List<Layer> Items = new List<Layer>();
         private int current;
 
-        internal LayerTable(RhinoDoc doc) { this.doc = doc; }
+        internal LayerTable() { }
 
         public int Count => Items.Count;
 
@@ -41,7 +40,6 @@ namespace Rhino.DocObjects.Tables
             if (layer == null || !Layer.IsValidName(layer.Name)) return -1;
             if (layer.Table != null)
                 layer = new Layer { Name = layer.Name, Color = layer.Color, ParentLayerId = layer.ParentLayerId, IsVisible = layer.IsVisible };
-            if (layer.Id == Guid.Empty || FindId(layer.Id) != null) layer.Id = Guid.NewGuid();
             layer.Table = this;
             if (FindByFullPath(layer.FullPath, -1) >= 0) { layer.Table = null; return -1; }
             layer.Index = Items.Count;
@@ -98,7 +96,7 @@ namespace Rhino.DocObjects.Tables
         {
             if (geometry == null) return Guid.Empty;
             var attrs = attributes?.Duplicate() ?? new ObjectAttributes { LayerIndex = doc.Layers.CurrentLayerIndex };
-            var obj = new RhinoObject(doc, geometry, attrs);
+            var obj = new RhinoObject(geometry, attrs);
             Items.Add(obj);
             return obj.Id;
         }
@@ -120,7 +118,7 @@ namespace Rhino.DocObjects.Tables
         public bool Delete(RhinoObject obj)
         {
             if (obj == null || obj.IsDeleted || !Items.Contains(obj)) return false;
-            if (obj.IsSelected(false) > 0) obj.SetSelected(false, false);
+            obj.SetSelected(false, false);
             obj.IsDeleted = true;
             return true;
         }
@@ -152,7 +150,7 @@ namespace Rhino.DocObjects.Tables
                 o.ClearSelection();
                 count++;
             }
-            RhinoDoc.OnDeselectAll(doc, count);
+            RhinoDoc.OnDeselectAll();
             return count;
         }
 

@@ -10,9 +10,10 @@ using Rhino.PlugIns;
 
 namespace Rhino.UI
 {
-    public enum ShowMessageButton { OK = 0, OKCancel = 1, YesNoCancel = 3, YesNo = 4 }
-    public enum ShowMessageIcon { None = 0, Error = 16, Question = 32, Exclamation = 48, Information = 64 }
-    public enum ShowMessageResult { None = 0, OK = 1, Cancel = 2, Yes = 6, No = 7 }
+    // The values are WinForms' MessageBox ones: ShowMessage casts between them.
+    public enum ShowMessageButton { OK = 0 }
+    public enum ShowMessageIcon { Error = 16, Exclamation = 48 }
+    public enum ShowMessageResult { OK = 1 }
 
     /// <summary>
     /// Docked panels: a registered panel class (a UserControl, keyed by its class Guid) is made once, by OpenPanel,

@@ -21,7 +21,6 @@ namespace Rhino.Display
         internal DisplayPipeline Display { get; }
 
         public RhinoViewport ActiveViewport { get; }
-        public RhinoViewport MainViewport => ActiveViewport;
         public bool Maximized { get; set; }
         public bool TitleVisible { get; set; } = true;
         /// <summary>What the last frame (and any dynamic drawing since) drew, in call order.</summary>
@@ -47,7 +46,7 @@ namespace Rhino.Display
 
         readonly RhinoDoc doc;
         internal RhinoViewport(RhinoDoc doc, string name) { this.doc = doc; Name = name; }
-        public string Name { get; set; }
+        public string Name { get; }
         public System.Drawing.Size Size => new System.Drawing.Size(W, H);
         public System.Drawing.Rectangle Bounds => new System.Drawing.Rectangle(0, 0, W, H);
         public Vector3d CameraX { get; private set; } = new Vector3d(1, 0, 0);
@@ -177,7 +176,7 @@ namespace Rhino.DocObjects.Tables
         public void Redraw() => ActiveView?.Redraw();
 
         public RhinoView Find(string mainViewportName, bool compareViewportNames) =>
-            views.FirstOrDefault(v => string.Equals(v.MainViewport.Name, mainViewportName, StringComparison.OrdinalIgnoreCase));
+            views.FirstOrDefault(v => string.Equals(v.ActiveViewport.Name, mainViewportName, StringComparison.OrdinalIgnoreCase));
 
         public RhinoView Add(string title, DefinedViewportProjection projection, System.Drawing.Rectangle position, bool floating)
         {

@@ -127,7 +127,7 @@ Public Class DocumentCommandsTests
                                                                    End Sub)
         Run("LWS_CsvReport")
         Assert.Equal(text, IO.File.ReadAllText(chosen).Replace(vbNewLine, "/"))
-        WhenFormShows(Function(f) f.Text = "Save csv report as", Sub(f) Click(f, "Cancel"))
+        Answer("Save csv report as", "Cancel")
         Run("LWS_CsvReport")
         Assert.True(IO.File.Exists(csv))
     End Sub

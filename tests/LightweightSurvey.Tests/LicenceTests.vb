@@ -11,18 +11,6 @@ Public Class LicenceTests
         End Get
     End Property
 
-    Private Shared Function Printed(action As Action) As String
-        Dim output As New IO.StringWriter()
-        Dim oldOut = Console.Out
-        Console.SetOut(output)
-        Try
-            action()
-        Finally
-            Console.SetOut(oldOut)
-        End Try
-        Return output.ToString()
-    End Function
-
     Private Shared Sub ResetLicence()
         Settings("ProductKey") = ""
         Settings("ActivationEmail") = ""

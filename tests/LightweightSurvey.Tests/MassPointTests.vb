@@ -5,7 +5,7 @@ Public Class MassPointTests
     ''' <summary>A user who takes a moment at each prompt, while the host's windows keep working.</summary>
     Private Class UserAtPrompt
         Inherits StringReader
-        Public Sub New(answers As String())
+        Public Sub New(ParamArray answers As String())
             MyBase.New(String.Join(vbLf, answers) & vbLf)
         End Sub
         Public Overrides Function ReadLine() As String
@@ -13,18 +13,6 @@ Public Class MassPointTests
             Return MyBase.ReadLine()
         End Function
     End Class
-
-    ''' <summary>Does what the user does (a click...), answering the prompts.</summary>
-    Private Sub Answering(act As Action, ParamArray answers As String())
-        Dim oldOut = Console.Out
-        Console.SetOut(New StringWriter())
-        Console.SetIn(New UserAtPrompt(answers))
-        Try
-            act()
-        Finally
-            Console.SetOut(oldOut)
-        End Try
-    End Sub
 
     ''' <summary>Fills the form once loaded: its Load runs the timers (DoEvents) before it is shown.</summary>
     Private Sub WhenLoaded(Of T As Form)(fill As Action(Of T))
@@ -75,7 +63,7 @@ Public Class MassPointTests
                 Click(f, "PictureBoxTakePhoto")
                 Click(f, "ButtonOk")
             End Sub)
-        Answering(Sub() Click(Panel(LWS_MagicToolBarPanel.ID), "PictureBoxAddMP"), "0,0,3", "4,2,3")
+        Printed(Sub() Click(Panel(LWS_MagicToolBarPanel.ID), "PictureBoxAddMP"), New UserAtPrompt("0,0,3", "4,2,3"))
         Dim o = doc.Objects.GetSelectedObjects(False, False).Single(), d = MassPointData.GetMassPointData(o)
         Assert.True(helpers)
         Assert.Equal("Mass Points::Deck A", doc.Layers(o.Attributes.LayerIndex).FullPath)
@@ -129,7 +117,7 @@ Public Class MassPointTests
         plain.Select(True, True)
         Assert.Contains("Not a valid MassPoint", Run("LWS_EditMassPoint", plain.Id.ToString(), ""))
         seat.Select(True, True)
-        WhenFormShows(Function(f) f.Text = "?", Sub(f) Click(f, "OK"))
+        Answer("?", "OK")
         WhenLoaded(Of LWS_SetMassPointsParamsForm)(Sub(f) Click(f, "ButtonDeleteMassPoint"))
         Assert.Contains("LWS_EditMassPoint: Success", Run("LWS_EditMassPoint"))
         Assert.Empty(MassPointData.GetExistingMassPoints(doc))
@@ -140,11 +128,11 @@ Public Class MassPointTests
         Dim doc = Survey()
         MassPointData.GetExistingMassPoints(doc).Single().Select(True, True)
         WhenFormShows(Of LWS_GetLocationForm)(Sub(f) Click(f, "PictureBoxPickLineCenter"))
-        Answering(Sub() Click(Panel(LWS_MagicToolBarPanel.ID), "PictureBoxMoveMP"), "0,0,3", "4000,0,3")
+        Printed(Sub() Click(Panel(LWS_MagicToolBarPanel.ID), "PictureBoxMoveMP"), New UserAtPrompt("0,0,3", "4000,0,3"))
         Dim moved = MassPointData.GetExistingMassPoints(doc).Single()
         Assert.Equal(New Point3d(2000, 0, 3), CType(moved.Geometry, Rhino.Geometry.Point).Location)
         Assert.Equal(4D, MassPointData.GetMassPointData(moved).FirstDimension)
-        Answering(Sub() MassPointData.MassPointObjRelocate(doc, True), "7,7,3")
+        Printed(Sub() MassPointData.MassPointObjRelocate(doc, True), New UserAtPrompt("7,7,3"))
         Assert.Equal(2, MassPointData.GetExistingMassPoints(doc).Count)
         Assert.Equal("2", Find(Panel(LWS_ResultPanel.ID), "LabelGlobalMassPtQty").Text)
     End Sub

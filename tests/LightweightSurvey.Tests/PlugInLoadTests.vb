@@ -112,11 +112,7 @@ Public Class PlugInLoadTests
                 CType(Find(f, "TabControlOpt"), TabControl).SelectedIndex = 1
                 CType(Find(f, "ListViewMPTypes"), ListView).Items(0).Selected = True
                 Click(f, "ButtonRemoveMassType")
-                WhenFormShows(Function(n) n.Text = "New QuickMasses",
-                    Sub(n)
-                        n.Controls.OfType(Of TextBox).Single().Text = "77"
-                        Click(n, "OK")
-                    End Sub)
+                Answer("New QuickMasses", "OK", "77")
                 Click(f, "ButtonAddMPQuickMasses")
                 Click(f, "OK")
             End Sub)

@@ -3,15 +3,6 @@ Imports LightweightSurvey.LightweightSurvey
 
 ''' <summary>Issue 8: setting up a project: options, decks, picture import, wizard.</summary>
 Public Class ProjectSetupTests
-    ''' <summary>Answers the next dialog so titled: types text in its text box, clicks button.</summary>
-    Private Shared Sub Answer(title As String, button As String, Optional text As String = Nothing)
-        WhenFormShows(Function(f) f.Text = title AndAlso f.Tag Is Nothing, Sub(f)
-            f.Tag = title
-            If text IsNot Nothing Then f.Controls.OfType(Of TextBox).First().Text = text
-            Click(f, button)
-        End Sub)
-    End Sub
-
     ''' <summary>Picks the file in the next file dialog (once its thumbnails are done, or Mono hangs).</summary>
     Private Shared Sub PickFile(path As String)
         WhenFormShows(Function(f) Find(f, "File name:") IsNot Nothing, Sub(f)

@@ -30,18 +30,14 @@ Public Class ReportTests
             Sub(report)
                 WhenFormShows(Function(f) f.Text = dialogTitle,
                               Sub(dialog)
-                                  AllControls(dialog).OfType(Of ComboBox).First(Function(c) c.Text.StartsWith("LWS-Report_ship")).Text = saved
-                                  AllControls(dialog).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                  Find(dialog, "LWS-Report_ship" & Path.GetExtension(fileName)).Text = saved
+                                  Click(dialog, "Save")
                               End Sub)
                 CType(report.GetType().GetProperty(item, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(report), ToolStripItem).PerformClick()
                 report.Close()
             End Sub)
         Run("LWS_VisualReport")
         Return saved
-    End Function
-
-    Private Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) AllControls(x).Prepend(x))
     End Function
 
     <Fact>

@@ -56,12 +56,17 @@ Public Module TestHost
 
     ''' <summary>Runs a command line as the host does, with the given answers on standard input; returns what it printed.</summary>
     Public Function Run(command As String, ParamArray answers As String()) As String
+        Return Printed(Sub() RhinoApp.RunScript(command, True), New StringReader(String.Join(vbLf, answers) & vbLf))
+    End Function
+
+    ''' <summary>Does what the user does (a command, a click...), with input, when given, on standard input; returns what it printed.</summary>
+    Public Function Printed(act As Action, Optional input As TextReader = Nothing) As String
         Dim output As New StringWriter()
         Dim oldOut = Console.Out
         Console.SetOut(output)
-        Console.SetIn(New StringReader(String.Join(vbLf, answers) & vbLf))
+        If input IsNot Nothing Then Console.SetIn(input)
         Try
-            RhinoApp.RunScript(command, True)
+            act()
         Finally
             Console.SetOut(oldOut)
         End Try
@@ -86,6 +91,15 @@ Public Module TestHost
 
     Public Sub WhenFormShows(Of T As Form)(fill As Action(Of T))
         WhenFormShows(Function(f) TypeOf f Is T, Sub(f) fill(CType(f, T)))
+    End Sub
+
+    ''' <summary>Answers the next dialog so titled: types text in its text box, clicks button.</summary>
+    Public Sub Answer(title As String, button As String, Optional text As String = Nothing)
+        WhenFormShows(Function(f) f.Text = title AndAlso f.Tag Is Nothing, Sub(f)
+            f.Tag = title
+            If text IsNot Nothing Then f.Controls.OfType(Of TextBox).First().Text = text
+            Click(f, button)
+        End Sub)
     End Sub
 
     ''' <summary>Finds a control of the form by name or, failing that, by its text.</summary>

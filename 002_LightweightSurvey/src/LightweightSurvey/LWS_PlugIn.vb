@@ -178,7 +178,7 @@ Namespace LightweightSurvey
 
     End Class
 
-    <System.Runtime.InteropServices.Guid("8e49c6f1-f7eb-4982-995d-b1d7be135b18")>
+    <Runtime.InteropServices.Guid("8e49c6f1-f7eb-4982-995d-b1d7be135b18")>
     Public Class LWS_ShowAnnotations
         Inherits SelteRenCommand
         Public Overrides ReadOnly Property EnglishName As String
@@ -214,7 +214,7 @@ Namespace LightweightSurvey
         End Function
     End Class
 
-    <System.Runtime.InteropServices.Guid("f8f54edf-37e7-4e98-8235-26d6dfc31326")>
+    <Runtime.InteropServices.Guid("f8f54edf-37e7-4e98-8235-26d6dfc31326")>
     Public Class LWS_VisualReport
         Inherits SelteRenCommand
         Public Overrides ReadOnly Property EnglishName As String

@@ -10,7 +10,6 @@ Namespace SelteRen
         Public ReadOnly Property ProductId As Guid
         Public ReadOnly Property ActivationEmail As String
         Public ReadOnly Property ProductCommercialName As String
-        Public ReadOnly Property EncryptedOfflineLicense As String
 
         ''' <summary>
         ''' The activation of this key on this computer in the server's store; 0 when none is known.
@@ -24,13 +23,13 @@ Namespace SelteRen
         ''' <summary>
         ''' The key is given back trimmed (Nothing as ""), so the caller stores it that way.
         ''' </summary>
+        ''' <param name="EncryptedOfflineLicense">Not kept: no offline licence is read.</param>
         Public Sub New(ByRef ProductKey As String, ProductId As Guid, ActivationEmail As String, ProductCommercialName As String, EncryptedOfflineLicense As String)
             ProductKey = If(ProductKey, "").Trim()
             Me.ProductKey = ProductKey
             Me.ProductId = ProductId
             Me.ActivationEmail = ActivationEmail
             Me.ProductCommercialName = ProductCommercialName
-            Me.EncryptedOfflineLicense = EncryptedOfflineLicense
         End Sub
 
         Public Overrides Function ToString() As String
