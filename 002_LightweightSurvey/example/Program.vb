@@ -1,8 +1,9 @@
 ''' <summary>
-''' Does the CAD host's part and no more: opens the document named on the command line (or creates it there), loads the
-''' plug-in as the host does (its licence check runs), runs each line of standard input as a command line, and closes
-''' the document at the end of input. The host is a native program, so the plug-in has no managed entry assembly: the
-''' host's work runs in an app domain of its own, where Assembly.GetEntryAssembly is Nothing.
+''' Does the CAD host's part and no more: loads the plug-in as the host does (its licence check runs), then opens the
+''' document named on the command line (or creates it there), so that the plug-in's data in it is read, runs each line of
+''' standard input as a command line, and closes the document at the end of input. The host is a native program, so the
+''' plug-in has no managed entry assembly: the host's work runs in an app domain of its own, where
+''' Assembly.GetEntryAssembly is Nothing.
 ''' </summary>
 Module Program
     Function Main(args As String()) As Integer
@@ -18,6 +19,8 @@ Module Program
 
     Private Sub RunHost()
         Dim path = CStr(AppDomain.CurrentDomain.GetData("DocumentPath"))
+        Dim plugInId As Guid
+        PlugIns.PlugIn.LoadPlugIn(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LightweightSurvey.dll"), plugInId)
         Dim doc As RhinoDoc
         If IO.File.Exists(path) Then
             doc = RhinoDoc.Open(path, False)
@@ -29,8 +32,6 @@ Module Program
             doc = RhinoDoc.Create(Nothing)
             doc.SaveAs(path)
         End If
-        Dim plugInId As Guid
-        PlugIns.PlugIn.LoadPlugIn(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LightweightSurvey.dll"), plugInId)
         Dim line = Console.ReadLine()
         While line IsNot Nothing
             RhinoApp.RunScript(line, True)

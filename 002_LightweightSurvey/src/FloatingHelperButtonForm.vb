@@ -29,6 +29,8 @@ Public Class FloatingHelperButtonForm
     End Sub
 
     Private Sub Form_Click(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
+        ' The press's capture is released first, so the driver's press lands at the centre, not back on this button.
+        Me.Capture = False
         ' The overlay is hidden on every press, including the corner case.
         _Viewfinder.Hide()
         ' Presses in the top-right corner of the 130x130 button (x > 80, y < 45) only send the "!"

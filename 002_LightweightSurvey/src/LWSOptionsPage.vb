@@ -52,6 +52,7 @@ Public Class LWSOptionsPage
         ' The value is stored as text, so reading it back must parse this ToString form.
         LWS_Plugin.Settings.SetString("LWS_Setting_HelperOkButtonLoc", _control.HelperOkButtonLoc.ToString)
         LWS_Plugin.Settings.SetString("LWS_Setting_AnnotationText", _control.AnnotationText)
+        LWS_Plugin.Settings.SetString("LWS_Setting_ReportLogo", _control.ReportLogoPath)
         RhinoApp.Write("Refreshing display and results... ")
         ' Pending messages are processed so the prompt shows before the refresh starts.
         RhinoApp.Wait()

@@ -120,6 +120,11 @@ Public Class LWS_AddDeckForm
     Private Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click
         If _DeckLayer IsNot Nothing Then
             If _DeckData IsNot Nothing Then
+                ' Two decks of one name would share one mass point sublayer; the edited deck is not its own duplicate.
+                If Not LWS_DeckLayerData.IsValidDeckName(_DeckData.DeckName, LWS_DeckLayerData.GetDecks(Doc).FindAll(Function(l) l.Id <> _DeckLayer.Id)) Then
+                    MsgBox("A deck named """ & _DeckData.DeckName & """ already exists.", MsgBoxStyle.Exclamation, "LWS_Error")
+                    Exit Sub
+                End If
                 Try
                     ' An exception after WriteToLayer sets Abort, but the layer data may already
                     ' be written and some points already moved.

@@ -929,7 +929,8 @@ Public Class MassPointData
         If CGS <> Result.Success Then
             Return Result.Failure
         End If
-
+        ' The point keeps its own Z, as the pick is made in plan.
+        GeneratorLoc.Z = CType(CType(MassPointObj, RhinoObject).Geometry, Rhino.Geometry.Point).Location.Z
 
         Return MassPointObjRelocate(doc, Duplicate, CType(MassPointObj, RhinoObject), GeneratorLoc, length1, length2)
 

@@ -93,7 +93,7 @@ Public Class DocumentCommandsTests
     Public Sub RelocateDecksToOrigin()
         Dim doc = Survey()
         Run("-LWS_RelocateDecksToOrigin")
-        Assert.Equal({"2,1,0", "1,2,3", "4,2,3", "2,2,6"}, doc.Objects.Select(Function(o) o.Geometry.GetBoundingBox(True).Min.ToString()))
+        Assert.Equal({"2,1,3", "1,2,3", "4,2,3", "2,2,6"}, doc.Objects.Select(Function(o) o.Geometry.GetBoundingBox(True).Min.ToString()))
         Assert.Equal({New Point3d(0, 0, 3), New Point3d(0, 0, 6)}, LWS_DeckLayerData.GetDecks(doc).Select(Function(l) LWS_DeckLayerData.GetDeckData(l).OriginPoint3D))
     End Sub
 

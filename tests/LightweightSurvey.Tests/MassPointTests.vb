@@ -123,12 +123,32 @@ Public Class MassPointTests
         Assert.Empty(MassPointData.GetExistingMassPoints(doc))
     End Sub
 
+    ''' <summary>A real press on the helper button, sent on the X display, gives one click at the screen centre.</summary>
+    <Fact>
+    Public Sub HelperButtonPressClicksOnceAtTheCentre()
+        Dim screen = Windows.Forms.Screen.PrimaryScreen.Bounds, helperPresses = 0, centreClicks = 0
+        Using target As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Rectangle(screen.Width \ 2 - 50, screen.Height \ 2 - 50, 100, 100)},
+              viewfinder As New WIN_ViewfinderForm(0), helper As New FloatingHelperButtonForm(viewfinder, LWS_OptionsControl.OkButtonLocationEnum.BottomRight, False)
+            AddHandler target.MouseClick, Sub() centreClicks += 1
+            AddHandler helper.MouseDown, Sub()
+                                             helperPresses += 1
+                                             If helperPresses > 1 Then helper.Hide() ' a repeat ends, and fails
+                                         End Sub
+            target.Show() : viewfinder.Show() : helper.Show()
+            Pump()
+            Cursor.Position = New Drawing.Point(helper.Left + helper.Width \ 2, helper.Bottom - 20)
+            SelteRen.MouseDriver.LeftClick()
+            Pump(1000)
+            Assert.Equal({1, 1}, {helperPresses, centreClicks})
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MoveAndDuplicateMassPoint()
         Dim doc = Survey()
         MassPointData.GetExistingMassPoints(doc).Single().Select(True, True)
         WhenFormShows(Of LWS_GetLocationForm)(Sub(f) Click(f, "PictureBoxPickLineCenter"))
-        Printed(Sub() Click(Panel(LWS_MagicToolBarPanel.ID), "PictureBoxMoveMP"), New UserAtPrompt("0,0,3", "4000,0,3"))
+        Printed(Sub() Click(Panel(LWS_MagicToolBarPanel.ID), "PictureBoxMoveMP"), New UserAtPrompt("0,0,0", "4000,0,0")) ' picked in plan
         Dim moved = MassPointData.GetExistingMassPoints(doc).Single()
         Assert.Equal(New Point3d(2000, 0, 3), CType(moved.Geometry, Rhino.Geometry.Point).Location)
         Assert.Equal(4D, MassPointData.GetMassPointData(moved).FirstDimension)

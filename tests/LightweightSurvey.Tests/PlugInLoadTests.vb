@@ -100,15 +100,18 @@ Public Class PlugInLoadTests
     Public Sub OptionsPageStoresWhatTheUserSetAndRefreshesTheDocument()
         NewDoc()
         Dim s = PlugIn.Settings, page = CType(New LWSOptionsPage().PageControl, LWS_OptionsControl)
-        Dim keys = {"LWS_Setting_AnnotationHeight", "LWS_Setting_ZoneHelperSize", "LWS_Setting_AnnotationText", "LWS_Setting_HelperOkButtonLoc"}
-        Dim before = keys.Zip({"15", "50", "%NAME% / %MASS%", "BottomRight"}, Function(k, d) s.GetString(k, d)).ToArray()
+        Dim keys = {"LWS_Setting_AnnotationHeight", "LWS_Setting_ZoneHelperSize", "LWS_Setting_AnnotationText", "LWS_Setting_HelperOkButtonLoc", "LWS_Setting_ReportLogo"}
+        Dim before = keys.Zip({"15", "50", "%NAME% / %MASS%", "BottomRight", ""}, Function(k, d) s.GetString(k, d)).ToArray()
         Dim types = LWS_TypeList.ReadMPTypes(), quick = LWS_QuickValues.ReadMPQuickValues("test")
+        Dim logo = Path.Combine(TempDir(), "logo.png")
+        Call New Bitmap(8, 8).Save(logo)
         WhenFormShows(Function(f) f.Text = "Options",
             Sub(f)
                 CType(Find(f, "NumericUpDownAnnotHeight"), NumericUpDown).Value = 42
                 CType(Find(f, "NumericUpDownZoneHelperSize"), NumericUpDown).Value = 120
                 Find(f, "TextBoxAnnotText").Text = "%NAME% (%ROOM%)"
                 CType(Find(f, "RadioButtonHelperLocTop"), RadioButton).Checked = True
+                page.ReportLogoPath = logo
                 CType(Find(f, "TabControlOpt"), TabControl).SelectedIndex = 1
                 CType(Find(f, "ListViewMPTypes"), ListView).Items(0).Selected = True
                 Click(f, "ButtonRemoveMassType")
@@ -118,7 +121,7 @@ Public Class PlugInLoadTests
             End Sub)
         Try
             Dim output = Run("Options")
-            Assert.Equal({"42", "120", "%NAME% (%ROOM%)", "Top"}, keys.Select(Function(k) s.GetString(k, "")))
+            Assert.Equal({"42", "120", "%NAME% (%ROOM%)", "Top", logo}, keys.Select(Function(k) s.GetString(k, "")))
             Assert.Equal({page.ExcessMassColor, page.MissingMassColor}, {s.GetColor("LWS_Setting_ExcessMassColor", Color.Empty), s.GetColor("LWS_Setting_MissingMassColor", Color.Empty)})
             Assert.Equal(types.Items.Skip(1), LWS_TypeList.ReadMPTypes().Items)
             Assert.Contains(77.0, LWS_QuickValues.ReadMPQuickValues("test").QuickMasses)

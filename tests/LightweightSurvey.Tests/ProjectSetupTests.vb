@@ -87,11 +87,25 @@ Public Class ProjectSetupTests
         Assert.Equal({"Mess"}, data.Rooms)
         Assert.Equal("Mass Points::Deck A", doc.Layers(data.MassPointLayerIndex(doc)).FullPath)
         Assert.Equal({True, False}, {ship.IsVisible, other.IsVisible})
+        Dim refusal = "", refusedStaysOpen = False
         WhenFormShows(Of LWS_OptionsForm)(Sub(f)
+            WhenFormShows(Of LWS_AddDeckForm)(Sub(d)
+                CType(Find(d, "ComboBoxLayers"), ComboBox).SelectedItem = other
+                Find(d, "TextBoxName").Text = "Deck A" ' the name of the deck on Main
+                WhenFormShows(Function(m) m.Text = "LWS_Error" OrElse m.Text = "Applying Deck data", Sub(m)
+                    refusal = m.Text
+                    Click(m, "OK")
+                End Sub)
+                Click(d, "ButtonOK")
+                refusedStaysOpen = d.Visible
+                If d.Visible Then Click(d, "ButtonCancel")
+            End Sub)
+            Click(f, "ButtonAddDeck")
             Answer("Removing Deck", "OK") : Click(f, "ButtonRemDeck")
             Click(f, "ButtonCancel")
         End Sub)
         Run("LWS_Options")
+        Assert.Equal({"LWS_Error", "True"}, {refusal, refusedStaysOpen.ToString()})
         Assert.Empty(LWS_DeckLayerData.GetDecks(doc))
     End Sub
 
@@ -112,10 +126,18 @@ Public Class ProjectSetupTests
         Assert.Equal(2, doc.Objects.Count())
     End Sub
 
+    ''' <summary>The skin installer runs with the host's Install keys in a temp Mono registry, under a temp HOME.</summary>
     <Fact>
-    Public Sub WizardImportsPictureAndFinishRelocatesDecks()
-        Dim doc = NewDoc("wizard.3dm")
+    Public Sub WizardImportsPictureAndFinishRelocatesDecksAndInstallsSkin()
+        Dim doc = NewDoc("wizard.3dm"), home = TempDir(), userHome = Environment.GetEnvironmentVariable("HOME")
         Dim deck = AddDeck(doc, "Deck A", New Point3d(12, 4, 0))
+        Dim shortcut = IO.Path.Combine(home, "Desktop", "Lightweight survey.lnk")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(shortcut))
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(home, "registry"))
+        Using install = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\McNeel\Rhinoceros\6.0\Install")
+            install.SetValue("ExePath", "/opt/Rhino 6/System/Rhino.exe")
+            install.SetValue("Path", "/opt/Rhino 6/System/")
+        End Using
         WhenFormShows(Of LWS_WizardForm)(Sub(f)
             Click(f, "Next")
             PickFile(Picture()) : Click(f, "ButtonGetJpgPath")
@@ -124,9 +146,18 @@ Public Class ProjectSetupTests
             Assert.Equal("Deck A", CType(Find(f, "ListViewDecks"), ListView).Items(0).Text)
             Click(f, "Next")
             CType(Find(f, "CheckBoxEnableDisable"), CheckBox).CheckState = CheckState.Unchecked
+            CType(Find(f, "CheckBoxInstallSkin"), CheckBox).Checked = True
+            Environment.SetEnvironmentVariable("HOME", home)
             Click(f, "Finish")
+            Environment.SetEnvironmentVariable("HOME", userHome)
         End Sub)
         Run("LWS_Wizard", "0,0,0", "100,0,0", "50", "10,0,0", "60,50,0", "Deck A", "Cancel")
+        For i = 1 To 100
+            If IO.File.Exists(shortcut) Then Exit For
+            Pump(100)
+        Next
+        Assert.Equal("LightweightSurvey_Skin.rhs", Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\McNeel\Rhinoceros\6.0\Scheme: LWS_Skin", "SkinDLLPath", Nothing))
+        Assert.Contains("TargetPath=/opt/Rhino 6/System/Rhino.exe", IO.File.ReadAllLines(shortcut))
         Assert.Equal(New Point3d(-2, -4, 0), doc.Objects.Single().Geometry.GetBoundingBox(True).Min)
         Assert.Equal(New Point3d(0, 0, 0), LWS_DeckLayerData.GetDeckData(deck).OriginPoint3D)
         Assert.False(PersistentSettings.RhinoAppSettings.GetBool("LwsEnabled", True))

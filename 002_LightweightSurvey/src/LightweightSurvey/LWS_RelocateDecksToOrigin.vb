@@ -23,7 +23,7 @@ Public Class LWS_RelocateDecksToOrigin
     End Function
 
     ''' <summary>
-    ''' For each deck, moves the deck geometry by minus its origin, recreates its mass points at
+    ''' For each deck, moves the deck geometry by minus its origin's X and Y, recreates its mass points at
     ''' their true location, and sets the deck origin to (0,0).
     ''' </summary>
     Public Shared Function RelocateDecksToOrigin(doc As RhinoDoc, Optional mode As RunMode = RunMode.Interactive) As Result
@@ -44,7 +44,7 @@ Public Class LWS_RelocateDecksToOrigin
             RhinoApp.WriteLine($"Deck Objects: " & doc.Objects.FindByLayer(Decklayer).Length)
             RhinoApp.WriteLine($"Deck MassPoints: " & doc.Objects.FindByLayer(MassLayer).Length)
             ' An origin of (12,4,0) moves every deck object by (-12,-4,0).
-            Dim MovingVector = New Geometry.Vector3d(DeckData.OriginPoint3D)
+            Dim MovingVector = New Geometry.Vector3d(DeckData.OriginPoint3D.X, DeckData.OriginPoint3D.Y, 0)
             For Each rhinoObj In doc.Objects.FindByLayer(Decklayer)
                 rhinoObj.Geometry.Transform(Geometry.Transform.Translation(-MovingVector))
                 rhinoObj.CommitChanges()
