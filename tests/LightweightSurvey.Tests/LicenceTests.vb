@@ -4,20 +4,6 @@ Imports LightweightSurvey.LightweightSurvey
 Public Class LicenceTests
     Private Const Key As String = "TEST00-TEST00-TEST00-TEST00"
 
-    ''' <summary>The plug-in's own settings (My.Settings is Friend).</summary>
-    Private Shared ReadOnly Property Settings As Object
-        Get
-            Return GetType(LightweightSurveyPlugIn).Assembly.GetType("LightweightSurvey.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        End Get
-    End Property
-
-    Private Shared Sub ResetLicence()
-        Settings("ProductKey") = ""
-        Settings("ActivationEmail") = ""
-        Settings.Save()
-        PersistentSettings.RhinoAppSettings.SetBool("SelteRenLicenseMode", False)
-    End Sub
-
     <Fact>
     Public Sub AboutShowsProductLicenceComputerChangelogAndCommands()
         Dim doc = NewDoc()
@@ -66,6 +52,7 @@ Public Class LicenceTests
         Try
             Assert.Contains("SelteRen licence mode: FloatingLicense", Run("-TK_SetLicenseMode", "SelteRenLicenseMode=True"))
             Assert.True(PersistentSettings.RhinoAppSettings.GetBool("SelteRenLicenseMode", False))
+            Answer("License", "Cancel") ' no licence is stored: the load asks for one
             Printed(Sub() CallPrivate(PlugIn, "OnLoad", ""))
             Assert.Contains("unable to read the licence activation", Printed(Sub() CallPrivate(PlugIn, "OnShutdown")))
             Run("-TK_SetLicenseMode", "SelteRenLicenseMode=False")

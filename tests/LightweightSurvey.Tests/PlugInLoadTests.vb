@@ -5,16 +5,22 @@ Imports Rhino.UI
 ''' <summary>Issue 5: the plug-in joined to the host.</summary>
 Public Class PlugInLoadTests
     ''' <summary>
-    ''' In an app domain of its own, as in the example host: the run's plug-in stays registered. The licence check
-    ''' refuses, so the weekly update check, which runs only after a passed check, does not run either (issue 6).
+    ''' In an app domain of its own, as in the example host: the run's plug-in stays registered. With no licence stored,
+    ''' the load asks for one in the licence dialog: a pair typed there is stored, then checked, and the check refuses as
+    ''' the server can't be reached; Cancel refuses and stores nothing. A refused load runs no weekly update check, which
+    ''' runs only after a passed check (issue 6), and its commands stay unknown.
     ''' </summary>
-    <Fact>
-    Public Sub HostLoadIsRefusedByTheLicenceAndTheCommandsStayUnknown()
+    <Theory>
+    <InlineData("OK", "LightWeight Survey 1.x: unable to check the licence, the SelteRen licence server can't be reached.", "TEST00-TEST00-TEST00-TEST00 someone@test.example")>
+    <InlineData("Cancel", "LightWeight Survey 1.x: no licence was entered, so the plug-in is not loaded.", " ")>
+    Public Sub HostLoadAsksForTheLicenceThenIsRefusedAndTheCommandsStayUnknown(button As String, refusal As String, stored As String)
         Dim domain = AppDomain.CreateDomain("Host", Nothing, New AppDomainSetup With {.ApplicationBase = Path.GetDirectoryName(GetType(PlugInLoadTests).Assembly.Location)})
+        domain.SetData("Button", button)
         domain.DoCallBack(AddressOf LoadAsTheHost)
-        Dim output = CStr(domain.GetData("Output"))
+        Dim output = CStr(domain.GetData("Output")), storedThere = CStr(domain.GetData("Stored"))
         AppDomain.Unload(domain)
-        Assert.Contains("LightWeight Survey 1.x: no licence is registered on this computer.", output)
+        Assert.Contains(refusal, output)
+        Assert.Equal(stored, storedThere)
         Assert.DoesNotContain("Checking updates", output)
         Assert.Contains("Unable to load plug-in ", output)
         Assert.Contains("Unknown command: LWS_About", output)
@@ -23,9 +29,16 @@ Public Class PlugInLoadTests
     Private Shared Sub LoadAsTheHost()
         Dim output As New StringWriter()
         Console.SetOut(output)
+        WhenFormShows(Function(f) f.Text = "License", Sub(f)
+            Find(f, "ProductKey").Text = "TEST00-TEST00-TEST00-TEST00"
+            Find(f, "ActivationEmail").Text = "someone@test.example"
+            Click(f, CStr(AppDomain.CurrentDomain.GetData("Button")))
+        End Sub)
         RhinoDoc.Create(Nothing)
         Rhino.PlugIns.PlugIn.LoadPlugIn(GetType(LightweightSurveyPlugIn).Assembly.Location, Nothing)
         RhinoApp.RunScript("LWS_About", True)
+        AppDomain.CurrentDomain.SetData("Stored", Settings("ProductKey") & " " & Settings("ActivationEmail"))
+        ResetLicence()
         AppDomain.CurrentDomain.SetData("Output", output.ToString())
     End Sub
 

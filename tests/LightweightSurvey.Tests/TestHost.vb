@@ -19,6 +19,20 @@ Public Module TestHost
         End Get
     End Property
 
+    ''' <summary>The plug-in's own settings (My.Settings is Friend).</summary>
+    Public ReadOnly Property Settings As Object
+        Get
+            Return GetType(LightweightSurveyPlugIn).Assembly.GetType("LightweightSurvey.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        End Get
+    End Property
+
+    Public Sub ResetLicence()
+        Settings("ProductKey") = ""
+        Settings("ActivationEmail") = ""
+        Settings.Save()
+        PersistentSettings.RhinoAppSettings.SetBool("SelteRenLicenseMode", False)
+    End Sub
+
     ''' <summary>Calls a non-public instance method by name.</summary>
     Public Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
         Return target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, args)

@@ -24,30 +24,37 @@ Namespace SelteRen
                    RhinoGet.GetString("Activation e-mail", False, email) <> Result.Success Then
                 Return Result.Cancel
             End If
-
-            Dim keyCheck As New System.ComponentModel.MaskedTextProvider(LicenseProductKeyMask)
-            If Not (keyCheck.Set(If(productKey, "").Trim()) AndAlso keyCheck.MaskCompleted) Then
-                RhinoApp.WriteLine("The product key must read " & LicenseProductKeyMask & " (letters or digits).")
-                Return Result.Failure
-            End If
-            If Not IsValidEmail(email) Then
-                RhinoApp.WriteLine("""" & email & """ is not a valid e-mail address.")
+            Dim refusal As String = StoreLicense(productKey, email)
+            If refusal IsNot Nothing Then
+                RhinoApp.WriteLine(refusal)
                 Return Result.Failure
             End If
 
             plugin.LicenseStatus = New SelterenLicenseStatus(productKey, plugin.Id, email, plugin.ProductCommercialName, My.Settings.EncryptedOfflineLicense)
-            My.Settings.ProductKey = productKey
-            My.Settings.ActivationEmail = email
-            My.Settings.Save()
             SelteRen_License.GetSelterenLicense(New SelteRen_SqlConnexion(DBName, SelteRenSqlServerURL, DBUserID, DBPassword), plugin.Logo, plugin.LicenseStatus)
             RhinoApp.WriteLine(plugin.LicenseStatus.MessageFeedback)
             Return If(plugin.LicenseStatus.ProductLoadEnabled, Result.Success, Result.Failure)
         End Function
 
         ''' <summary>
+        ''' Checks the key against LicenseProductKeyMask and the e-mail, then stores the pair (the key trimmed) in
+        ''' My.Settings. Gives why the pair is refused, or Nothing once it is stored.
+        ''' </summary>
+        Friend Shared Function StoreLicense(ByRef ProductKey As String, Email As String) As String
+            ProductKey = If(ProductKey, "").Trim()
+            Dim keyCheck As New System.ComponentModel.MaskedTextProvider(LicenseProductKeyMask)
+            If Not (keyCheck.Set(ProductKey) AndAlso keyCheck.MaskCompleted) Then Return "The product key must read " & LicenseProductKeyMask & " (letters or digits)."
+            If Not IsValidEmail(Email) Then Return """" & Email & """ is not a valid e-mail address."
+            My.Settings.ProductKey = ProductKey
+            My.Settings.ActivationEmail = Email
+            My.Settings.Save()
+            Return Nothing
+        End Function
+
+        ''' <summary>
         ''' The licence dialog: the key in a box masked by LicenseProductKeyMask, and the e-mail.
         ''' </summary>
-        Private Shared Function AskLicense(Logo As Icon, ByRef ProductKey As String, ByRef Email As String) As Boolean
+        Friend Shared Function AskLicense(Logo As Icon, ByRef ProductKey As String, ByRef Email As String) As Boolean
             Using form As New Form With {.Text = "License", .Icon = Logo, .FormBorderStyle = FormBorderStyle.FixedDialog, .MinimizeBox = False,
                                          .MaximizeBox = False, .StartPosition = FormStartPosition.CenterScreen, .ClientSize = New Size(330, 110)}
                 Dim keyBox As New MaskedTextBox(LicenseProductKeyMask) With {.Name = "ProductKey", .Text = ProductKey, .Location = New Point(100, 12), .Width = 220}

@@ -32,9 +32,20 @@ Namespace SelteRen
 
         Public Sub GetSelterenLicense(Sql As SelteRen_SqlConnexion, Logo As Icon, Status As SelterenLicenseStatus)
             Status.ProductLoadEnabled = False
+            ' With no licence stored, the licence dialog asks for one; the pair entered is stored, then checked.
             If String.IsNullOrEmpty(Status.ProductKey) OrElse Not IsValidEmail(Status.ActivationEmail) Then
-                Status.MessageFeedback = Status.ProductCommercialName & ": no licence is registered on this computer. Enter the product key and the activation e-mail with the License command."
-                Return
+                Dim productKey As String = Status.ProductKey, email As String = Status.ActivationEmail
+                If Not SelteRen_Command_Template_License.AskLicense(Logo, productKey, email) Then
+                    Status.MessageFeedback = Status.ProductCommercialName & ": no licence was entered, so the plug-in is not loaded."
+                    Return
+                End If
+                Dim refusal As String = SelteRen_Command_Template_License.StoreLicense(productKey, email)
+                If refusal IsNot Nothing Then
+                    Status.MessageFeedback = Status.ProductCommercialName & ": " & refusal & " The plug-in is not loaded."
+                    Return
+                End If
+                Status.ProductKey = productKey
+                Status.ActivationEmail = email
             End If
             Try
                 Status.StoreID = Convert.ToInt32(StatusQuery(Sql, StoreIDQuery, Status))

@@ -6,9 +6,9 @@ Namespace SelteRen
     ''' </summary>
     Public Class SelterenLicenseStatus
 
-        Public ReadOnly Property ProductKey As String
+        Public Property ProductKey As String
         Public ReadOnly Property ProductId As Guid
-        Public ReadOnly Property ActivationEmail As String
+        Public Property ActivationEmail As String
         Public ReadOnly Property ProductCommercialName As String
 
         ''' <summary>
