@@ -12,6 +12,12 @@ namespace BriveRo
         {
             try
             {
+                if (disposing)
+                {
+                    StopCam();
+                    _capture?.Dispose();
+                    _frame?.Dispose();
+                }
                 if (disposing && components is object)
                 {
                     components.Dispose();

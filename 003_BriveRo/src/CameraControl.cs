@@ -21,9 +21,8 @@ namespace BriveRo
             get
             {
                 // A copy is returned so the host keeps its picture after the next frame replaces
-                // Image. If no frame has arrived yet, Image is null and the Bitmap constructor
-                // throws.
-                return new Bitmap(PictureBoxWebcam.Image);
+                // Image. If no frame has arrived yet, there is no picture.
+                return PictureBoxWebcam.Image is null ? null : new Bitmap(PictureBoxWebcam.Image);
             }
         }
 
@@ -53,7 +52,15 @@ namespace BriveRo
                 {
                     try
                     {
-                        PictureBoxWebcam.Image = _frame.ToBitmap();
+                        // ImageGrabbed comes on the capture's thread: the frame is shown on the control's
+                        // own thread, and the frame it replaces is disposed.
+                        var frame = _frame.ToBitmap();
+                        BeginInvoke((Action)(() =>
+                        {
+                            var previous = PictureBoxWebcam.Image;
+                            PictureBoxWebcam.Image = frame;
+                            previous?.Dispose();
+                        }));
                     }
                     catch (Exception ex)
                     {
@@ -111,7 +118,7 @@ namespace BriveRo
         {
             if (_capture != null && _capture.Ptr != IntPtr.Zero)
             {
-                if (CaptureOnGoing)
+                if (CaptureOnGoing && PictureBoxWebcam.Image is object)
                 {
                     _capture.Stop();
                     // The event is raised after Stop, so handlers reading Picture get the shot
@@ -133,6 +140,8 @@ namespace BriveRo
             else
                 CamIndex = 0;
             StopCam();
+            _capture.ImageGrabbed -= ProcessFrame;
+            _capture.Dispose();
             _capture = new VideoCapture(CamIndex, VideoCapture.API.Any);
             _capture.ImageGrabbed += ProcessFrame;
             try
@@ -142,6 +151,7 @@ namespace BriveRo
             }
             catch (Exception ex)
             {
+                System.Windows.Forms.MessageBox.Show(ex.Message);
                 CaptureOnGoing = false;
             }
         }

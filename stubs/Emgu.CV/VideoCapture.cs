@@ -2,18 +2,18 @@
 using System;
 using System.Drawing;
 using System.IO;
-using System.Windows.Forms;
 
 namespace Emgu.CV
 {
-    public class VideoCapture
+    public class VideoCapture : IDisposable
     {
         public enum API { Any }
 
         // The camera's picture; null when no device answers at this index.
         private readonly Bitmap _image;
 
-        private readonly Timer _timer = new Timer { Interval = 40 };
+        // Frames are grabbed every 40 ms on a thread-pool thread, not on the thread that made the capture.
+        private readonly System.Threading.Timer _timer;
 
         public event EventHandler ImageGrabbed;
 
@@ -23,20 +23,34 @@ namespace Emgu.CV
             if (File.Exists(path))
                 using (var file = Image.FromFile(path))
                     _image = new Bitmap(file);
-            _timer.Tick += (sender, e) => ImageGrabbed?.Invoke(this, EventArgs.Empty);
+            // One grab at a time, as a capture's own grab loop runs.
+            _timer = new System.Threading.Timer(state => { lock (_timer) ImageGrabbed?.Invoke(this, EventArgs.Empty); });
         }
 
-        public IntPtr Ptr => _image == null ? IntPtr.Zero : new IntPtr(1);
+        private bool _disposed;
+
+        // Zero when no device answers, and once the capture is disposed.
+        public IntPtr Ptr => _image == null || _disposed ? IntPtr.Zero : new IntPtr(1);
 
         public void Start()
         {
             if (_image != null)
-                _timer.Start();
+                _timer.Change(40, 40);
         }
 
         public void Stop()
         {
-            _timer.Stop();
+            _timer.Change(System.Threading.Timeout.Infinite, System.Threading.Timeout.Infinite);
+        }
+
+        // Waits for a grab under way to end.
+        public void Dispose()
+        {
+            lock (_timer)
+            {
+                _timer.Dispose();
+                _disposed = true;
+            }
         }
 
         public bool Retrieve(Mat image, int flag)
@@ -49,11 +63,13 @@ namespace Emgu.CV
         }
     }
 
-    public class Mat
+    public class Mat : IDisposable
     {
         internal Bitmap Frame;
 
         public Bitmap ToBitmap() => Frame == null ? null : new Bitmap(Frame);
+
+        public void Dispose() => Frame?.Dispose();
     }
 }
 

@@ -5,6 +5,7 @@ using System.IO;
 using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
+using Emgu.CV;
 using Xunit;
 
 namespace BriveRo.Tests
@@ -43,6 +44,15 @@ namespace BriveRo.Tests
             throw new TimeoutException("The feed never showed " + color.Name);
         }
 
+        private static VideoCapture Capture(CameraControl camera) =>
+            (VideoCapture)typeof(CameraControl).GetField("_capture", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(camera);
+
+        private static bool IsDisposed(Image image)
+        {
+            try { return image.Width < 0; }
+            catch (ArgumentException) { return true; }
+        }
+
         [Fact]
         public void ShutterRaisesPhotoTakenWithACopyOfTheFrame()
         {
@@ -52,7 +62,21 @@ namespace BriveRo.Tests
                 var camera = new CameraControl(0);
                 form.Controls.Add(camera);
                 form.Show();
+                int shots = 0;
+                camera.PhotoTaken += (sender, e) => shots++;
+                // Before the first frame the shutter has nothing to take.
+                Click(Box(camera, "PictureBoxTakePhoto"));
+                Assert.Equal(0, shots);
+                // Frames come on the capture's thread; the feed is set on the control's own thread.
+                int ui = Thread.CurrentThread.ManagedThreadId, offThread = 0;
+                Box(camera, "PictureBoxWebcam").Invalidated += (sender, e) => { if (Thread.CurrentThread.ManagedThreadId != ui) offThread++; };
                 var feed = WaitForFeed(camera, Color.Red);
+                var watch = Stopwatch.StartNew();
+                while (Box(camera, "PictureBoxWebcam").Image == feed && watch.ElapsedMilliseconds < 5000)
+                    Application.DoEvents();
+                Assert.Equal(0, offThread);
+                Assert.True(IsDisposed(feed), "The frame replaced in the feed is disposed");
+                feed = (Bitmap)Box(camera, "PictureBoxWebcam").Image;
                 Image picture = null;
                 camera.PhotoTaken += (sender, e) => picture = camera.Picture;
                 Click(Box(camera, "PictureBoxTakePhoto"));
@@ -61,7 +85,9 @@ namespace BriveRo.Tests
                 Assert.Equal(new Size(4, 3), photo.Size);
                 Assert.Equal(Color.Black.ToArgb(), photo.GetPixel(0, 0).ToArgb());
                 Assert.Equal(Color.Red.ToArgb(), photo.GetPixel(3, 2).ToArgb());
-                camera.StopCam();
+                var capture = Capture(camera);
+                camera.Dispose();
+                Assert.Equal(IntPtr.Zero, capture.Ptr);
             }
         }
 
@@ -76,8 +102,10 @@ namespace BriveRo.Tests
                 form.Controls.Add(camera);
                 form.Show();
                 WaitForFeed(camera, Color.Red);
+                var first = Capture(camera);
                 Click(Box(camera, "PictureBoxChangeCamera"));
                 WaitForFeed(camera, Color.Blue);
+                Assert.Equal(IntPtr.Zero, first.Ptr);
                 camera.StopCam();
             }
         }
