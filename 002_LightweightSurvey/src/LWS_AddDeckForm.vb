@@ -147,6 +147,7 @@ Public Class LWS_AddDeckForm
                     ' case.
                     Me.DialogResult = DialogResult.OK
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, "LWS_Error")
                     Me.DialogResult = DialogResult.Abort
                 End Try
             End If

@@ -20,7 +20,7 @@ Module DatasetConverters
 
         Dim sb As New StringBuilder()
         sb.Append("<table class=""LWSTableReportStyle"">")
-        sb.Append("<caption>" & inTable.TableName & "</caption>")
+        sb.Append("<caption>" & System.Net.WebUtility.HtmlEncode(inTable.TableName) & "</caption>")
         sb.Append(DataTableHeaderToHtml(inTable))
         ' Uses the last row as the table footer and turns "Pictures" cells into file links.
         sb.Append(DataTableBodyAndFooterToHtml(inTable, True, "Pictures"))
@@ -34,7 +34,7 @@ Module DatasetConverters
 
         sb.Append("<thead><tr>")
         For Each dColumn As DataColumn In dTable.Columns
-            sb.AppendFormat("<th>{0}</th>", dColumn.ColumnName)
+            sb.AppendFormat("<th>{0}</th>", System.Net.WebUtility.HtmlEncode(dColumn.ColumnName))
         Next
         sb.Append("</tr></thead>")
 
@@ -46,7 +46,7 @@ Module DatasetConverters
 
         sb.Append("<tbody>")
         ' Stops one row short, because the last row is written separately as either a body row or
-        ' the footer. The table needs at least one row, since the last row is read by index.
+        ' the footer. A table without rows has no last row to write.
         For i As Integer = 0 To dTable.Rows.Count - 2
             Dim dRow As DataRow = dTable.Rows(i)
             sb.Append("<tr>")
@@ -61,37 +61,37 @@ Module DatasetConverters
                             ' Paths whose file no longer exists are dropped from the output.
                             If My.Computer.FileSystem.FileExists(myLink) Then
                                 Dim name As String = My.Computer.FileSystem.GetFileInfo(myLink).Name
-                                Dim linkString As String = ("<a href=""file:///" & myLink & """>" & name & "</a>")
+                                Dim linkString As String = ("<a href=""file:///" & myLink & """>" & System.Net.WebUtility.HtmlEncode(name) & "</a>")
                                 FinalString += (linkString & "<br>")
                             End If
                         Next
                     End If
                     sb.AppendFormat("<td>{0}</td>", FinalString)
                 Else
-                    sb.AppendFormat("<td>{0}</td>", dRow.Item(j))
+                    sb.AppendFormat("<td>{0}</td>", System.Net.WebUtility.HtmlEncode(dRow.Item(j).ToString))
                 End If
             Next
             sb.Append("</tr>")
         Next
 
-        If LastRowIsFooter = False Then
+        If LastRowIsFooter = False AndAlso dTable.Rows.Count > 0 Then
             Dim dRow As DataRow = dTable.Rows(dTable.Rows.Count - 1)
             sb.Append("<tr>")
             For j As Integer = 0 To dTable.Columns.Count - 1
-                sb.AppendFormat("<td>{0}</td>", dRow.Item(j))
+                sb.AppendFormat("<td>{0}</td>", System.Net.WebUtility.HtmlEncode(dRow.Item(j).ToString))
             Next
             sb.Append("</tr>")
         End If
 
         sb.Append("</tbody>")
 
-        If LastRowIsFooter = True Then
+        If LastRowIsFooter = True AndAlso dTable.Rows.Count > 0 Then
             sb.Append(ControlChars.NewLine)
             sb.Append("<tfoot>")
             Dim dRow As DataRow = dTable.Rows(dTable.Rows.Count - 1)
             sb.Append("<tr>")
             For j As Integer = 0 To dTable.Columns.Count - 1
-                sb.AppendFormat("<td>{0}</td>", dRow.Item(j))
+                sb.AppendFormat("<td>{0}</td>", System.Net.WebUtility.HtmlEncode(dRow.Item(j).ToString))
             Next
             sb.Append("</tr>")
             sb.Append("</tfoot>")
@@ -117,7 +117,7 @@ Module DatasetConverters
 
     Function DataTableToCsv(ByVal inTable As DataTable, ByVal Separator As String) As String
         Dim sb As New StringBuilder()
-        sb.Append(inTable.TableName & ControlChars.NewLine)
+        sb.Append(CsvField(inTable.TableName, Separator) & ControlChars.NewLine)
         sb.Append(DataTableHeaderToCsv(inTable, Separator) & ControlChars.NewLine)
         ' The header and body each already end with a newline, so the extra newline leaves a blank
         ' line after each block.
@@ -130,7 +130,7 @@ Module DatasetConverters
         Dim sb As New StringBuilder()
 
         For Each dColumn As DataColumn In dTable.Columns
-            sb.AppendFormat("{0}{1}", dColumn.ColumnName, Separator)
+            sb.AppendFormat("{0}{1}", CsvField(dColumn.ColumnName, Separator), Separator)
         Next
 
         sb.Append(ControlChars.NewLine)
@@ -152,21 +152,30 @@ Module DatasetConverters
                             If My.Computer.FileSystem.FileExists(myLink) Then
                                 Dim name As String = My.Computer.FileSystem.GetFileInfo(myLink).Name
                                 ' The file names of existing pictures are joined with " // "
-                                ' inside one field. The separator is not escaped, so a name
-                                ' containing it shifts the columns.
+                                ' inside one field.
                                 FinalString += (name & " // ")
                             End If
                         Next
                     End If
-                    sb.AppendFormat("{0}{1}", FinalString, Separator)
+                    sb.AppendFormat("{0}{1}", CsvField(FinalString, Separator), Separator)
                 Else
-                    sb.AppendFormat("{0}{1}", dRow.Item(j), Separator)
+                    sb.AppendFormat("{0}{1}", CsvField(dRow.Item(j).ToString, Separator), Separator)
                 End If
             Next
             sb.Append(ControlChars.NewLine)
         Next
 
         Return sb.ToString()
+    End Function
+
+    ''' <summary>
+    ''' A value holding the separator, a quote or a line break is quoted, its quotes doubled.
+    ''' </summary>
+    Private Function CsvField(ByVal Value As String, ByVal Separator As String) As String
+        If Value.Contains(Separator) OrElse Value.IndexOfAny({""""c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & Value.Replace("""", """""") & """"
+        End If
+        Return Value
     End Function
 
     Sub ExportDataSetToExcel2007(ByVal MySet As DataSet, ByVal LastRowIsFooter As Boolean, ByVal ListLinksHeader As String, ByVal OutPutPath As String)
@@ -240,13 +249,15 @@ Module DatasetConverters
 
                         If LinkList IsNot Nothing AndAlso LinkList.Count > 0 Then
                             CellData.SetCellType(CellType.Formula)
+                            Dim FirstLinkPlaced As Boolean = False
 
                             For CellMaxMergeCount As Integer = 0 To LinkList.Count - 1
                                 Dim myLink As String = LinkList.Item(CellMaxMergeCount)
                                 If My.Computer.FileSystem.FileExists(myLink) Then
                                     Dim name As String = My.Computer.FileSystem.GetFileInfo(myLink).Name
-                                    ' The first picture link goes in the data row's own cell.
-                                    If CellMaxMergeCount = 0 Then
+                                    ' The first existing picture's link goes in the data row's own cell.
+                                    If Not FirstLinkPlaced Then
+                                        FirstLinkPlaced = True
                                         Dim formulaSB As New StringBuilder
                                         formulaSB.Append("HYPERLINK(""")
                                         formulaSB.Append(myLink)
@@ -329,9 +340,10 @@ Module DatasetConverters
         Next
 
         ' File.Create overwrites any existing file at OutPutPath.
-        Dim FS As FileStream = File.Create(OutPutPath)
-        workbook.Write(FS)
-        FS.Close()
+        Using FS As FileStream = File.Create(OutPutPath)
+            workbook.Write(FS)
+            FS.Close()
+        End Using
     End Sub
 
 End Module

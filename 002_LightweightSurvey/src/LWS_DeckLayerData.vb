@@ -370,7 +370,7 @@ Public Class LWS_DeckLayerData
         Catch ex As Exception
             MsgBox("The SelectedLayer does not exist in doc." & vbCrLf &
                    ex.Message & vbCrLf &
-                   Deck.FullPath,
+                   Deck?.FullPath,
                    MsgBoxStyle.Critical, "LWS_Error")
             Exit Sub
         End Try

@@ -28,6 +28,9 @@ Public Class LWS_DeckSelectionPanel
     End Property
 
     Sub RefreshDisplay()
+        For Each OldButton As Control In FLP_DecksButtons.Controls.Cast(Of Control).ToList()
+            OldButton.Dispose()
+        Next
         FLP_DecksButtons.Controls.Clear()
         Dim AllDecks As List(Of Layer) = LWS_DeckLayerData.GetDecks(Doc)
         For Each DeckLayer As Layer In AllDecks

@@ -13,7 +13,7 @@ Friend Module LWS_EventsHandlers
         RemoveHandler RhinoDoc.DeselectObjects, AddressOf OnSelectDeselectRhinoObjects
         Dim MyDoc As RhinoDoc = RhinoDoc.ActiveDoc
         Dim MPObjs As List(Of RhinoObject) = MassPointData.GetSelectedMassPoints(MyDoc)
-        Panels.OpenPanel(LWS_ResultPanel.ID)
+        Panels.OpenPanel(LWS_SelectedMPPanel.ID)
         Dim MySelectedPointPanel = TryCast(Panels.GetPanel(LWS_SelectedMPPanel.ID, MyDoc), LWS_SelectedMPPanel)
         If MySelectedPointPanel IsNot Nothing Then MySelectedPointPanel.UpdateDisplayFromMassPoint(MPObjs, MyDoc)
         AddHandler RhinoDoc.SelectObjects, AddressOf OnSelectDeselectRhinoObjects

@@ -64,6 +64,7 @@ Public Class LWS_MagicToolBarPanel
                     If Pic IsNot Nothing Then
                         ' The grey copy is drawn as Image on top of the colored BackgroundImage,
                         ' so the button looks disabled without losing its original icon.
+                        Pic.Image?.Dispose()
                         Pic.Image = TomKod.WindowsUtilities.BWImage(Pic.BackgroundImage)
                     End If
 
@@ -77,6 +78,7 @@ Public Class LWS_MagicToolBarPanel
                 Dim Pic As PictureBox = TryCast(Ctl, PictureBox)
                 If Pic IsNot Nothing Then
                     ' Clearing Image lets the colored BackgroundImage show again.
+                    Pic.Image?.Dispose()
                     Pic.Image = Nothing
                 End If
             Next
@@ -292,6 +294,9 @@ Public Class LWS_MagicToolBarPanel
         Dim window As New LWS_VisualReportForm(LWSData, Doc.Name, Doc, Decks, ProjectImagesNames, ProjectImages)
 
         window.ShowDialog(RhinoWindows.RhinoWinApp.MainWindow)
+        window.Dispose()
+        Decks.ForEach(Sub(d) d.Dispose())
+        ProjectImages.ForEach(Sub(p) p.Dispose())
     End Sub
 
 #End Region ' Event Handler

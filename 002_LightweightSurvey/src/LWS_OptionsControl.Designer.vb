@@ -220,7 +220,7 @@ Partial Class LWS_OptionsControl
         'ButtonRemoveMassType
         '
         Me.ButtonRemoveMassType.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ButtonRemoveMassType.Location = New System.Drawing.Point(549, 151)
+        Me.ButtonRemoveMassType.Location = New System.Drawing.Point(189, 151)
         Me.ButtonRemoveMassType.Name = "ButtonRemoveMassType"
         Me.ButtonRemoveMassType.Size = New System.Drawing.Size(108, 23)
         Me.ButtonRemoveMassType.TabIndex = 4

@@ -123,6 +123,7 @@ Public Class LWS_OptionsControl
         If My.Computer.FileSystem.FileExists(ReportLogoPath) Then
             Try
                 TextBoxLogoPath.Text = ReportLogoPath
+                PictureBoxLogo.BackgroundImage?.Dispose()
                 PictureBoxLogo.BackgroundImage = Bitmap.FromFile(ReportLogoPath)
             Catch ex As Exception
                 ReportLogoPath = ""
@@ -435,9 +436,10 @@ Public Class LWS_OptionsControl
     Private Sub ButtonAddMPQuickMasses_Click(sender As Object, e As EventArgs) Handles ButtonAddMPQuickMasses.Click
         Dim newValue As Double = 0
         ' The dialog accepts values from 0 to 999999999.
-        Rhino.UI.Dialogs.ShowNumberBox("New QuickMasses", "Please enter the new QuickMass value", newValue, 0.0#, 999999999.0#)
-        _QuickDefaultValues.AddQuickMasses(newValue)
-        RefreshControlDisplay()
+        If Rhino.UI.Dialogs.ShowNumberBox("New QuickMasses", "Please enter the new QuickMass value", newValue, 0.0#, 999999999.0#) Then
+            _QuickDefaultValues.AddQuickMasses(newValue)
+            RefreshControlDisplay()
+        End If
     End Sub
 
     Private Sub ButtonRemoveMPQuickMasses_Click(sender As Object, e As EventArgs) Handles ButtonRemMPQuickMasses.Click
@@ -450,10 +452,11 @@ Public Class LWS_OptionsControl
 
     Private Sub ButtonAddMPQuickQuantity_Click(sender As Object, e As EventArgs) Handles ButtonAddMPQuickQuantity.Click
         Dim newValue As Double = 0
-        Rhino.UI.Dialogs.ShowNumberBox("New QuickQuantity", "Please enter the new QuickQuantity value", newValue, 0.0#, 999999999.0#)
-        ' CInt rounds halves to the even integer, so 2.5 gives 2 and 3.5 gives 4.
-        _QuickDefaultValues.AddQuickQty(CInt(newValue))
-        RefreshControlDisplay()
+        If Rhino.UI.Dialogs.ShowNumberBox("New QuickQuantity", "Please enter the new QuickQuantity value", newValue, 0.0#, 999999999.0#) Then
+            ' CInt rounds halves to the even integer, so 2.5 gives 2 and 3.5 gives 4.
+            _QuickDefaultValues.AddQuickQty(CInt(newValue))
+            RefreshControlDisplay()
+        End If
     End Sub
 
     Private Sub ButtonRemoveMPQuickQuantity_Click(sender As Object, e As EventArgs) Handles ButtonRemMPQuickQuantity.Click
@@ -465,9 +468,10 @@ Public Class LWS_OptionsControl
 
     Private Sub ButtonAddMPQuickOffset_Click(sender As Object, e As EventArgs) Handles ButtonAddMPQuickOffset.Click
         Dim newValue As Double = 0
-        Rhino.UI.Dialogs.ShowNumberBox("New QuickOffset", "Please enter the new QuickOffset value", newValue, 0.0#, 999999999.0#)
-        _QuickDefaultValues.AddQuickOffset(newValue)
-        RefreshControlDisplay()
+        If Rhino.UI.Dialogs.ShowNumberBox("New QuickOffset", "Please enter the new QuickOffset value", newValue, 0.0#, 999999999.0#) Then
+            _QuickDefaultValues.AddQuickOffset(newValue)
+            RefreshControlDisplay()
+        End If
     End Sub
 
     Private Sub ButtonRemoveMPQuickOffset_Click(sender As Object, e As EventArgs) Handles ButtonRemMPQuickOffset.Click

@@ -177,10 +177,11 @@ Imports System.IO
 
     Shared Sub WriteMPQuickValues(ByVal MyQuickDefaultValues As LWS_QuickValues, ByVal sender As String)
         Try
-            Dim Sream As Stream = File.Create(MassPointQuickNameListFilePath)
-            Dim BinaryFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            BinaryFormatter.Serialize(Sream, MyQuickDefaultValues)
-            Sream.Close()
+            Using Sream As Stream = File.Create(MassPointQuickNameListFilePath)
+                Dim BinaryFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                BinaryFormatter.Serialize(Sream, MyQuickDefaultValues)
+                Sream.Close()
+            End Using
         Catch ex As Exception
             MsgBox("WriteMPQuickNameList() failed, resquested by " & sender)
         End Try

@@ -111,9 +111,10 @@ Public Class LWS_ResultPanel
         Try
 
             ' Assigning Checked raises CheckedChanged when the value changes, which writes both
-            ' settings and refreshes the panel.
+            ' settings and refreshes the panel, so both are read before either is assigned.
+            Dim MustDisplayProjectGCenter As Boolean = LWS_Plugin.Settings.GetBool("MustDisplayProjectGCenter", False)
             Me.CheckBoxDeckGeneralMasses.Checked = LWS_Plugin.Settings.GetBool("MustDisplayDeckGCenter", False)
-            Me.CheckBoxProjectGlobalMasses.Checked = LWS_Plugin.Settings.GetBool("MustDisplayProjectGCenter", False)
+            Me.CheckBoxProjectGlobalMasses.Checked = MustDisplayProjectGCenter
         Catch ex As Exception
 
         End Try

@@ -35,7 +35,7 @@ Public Class LWS_SelectedMPPanel
             DisplayUpdate(MassPointObjects(i), False, doc)
         Next
 
-        Rhino.RhinoApp.WriteLine("Finished. Duration: " & (DateTime.Now - Duration).Seconds.ToString & "." & (DateTime.Now - Duration).Milliseconds.ToString)
+        Rhino.RhinoApp.WriteLine("Finished. Duration: " & (DateTime.Now - Duration).TotalSeconds.ToString("0.000", Globalization.CultureInfo.InvariantCulture))
 
     End Sub
 
@@ -50,10 +50,21 @@ Public Class LWS_SelectedMPPanel
         TextBoxMassType.Text = ""
         TextBoxZOffsetToDeck.Text = ""
         TextBoxUnitaryMass.Text = ""
+        DisposePictures()
         FLP_Pictures.Controls.Clear()
         TextBoxMassType.BackColor = SystemColors.Control
         LabelMultiplierType.ForeColor = Color.Black
 
+    End Sub
+
+    ''' <summary>
+    ''' The listed pictures and their images are disposed before the list is cleared, so their files are released.
+    ''' </summary>
+    Private Sub DisposePictures()
+        For Each OldPicture As Control In FLP_Pictures.Controls.Cast(Of Control).ToList()
+            OldPicture.BackgroundImage?.Dispose()
+            OldPicture.Dispose()
+        Next
     End Sub
 
     Private Sub DisplayUpdate(MassPointObject As Rhino.DocObjects.RhinoObject, IgnoreCurrentDisplayedItem As Boolean, doc As Rhino.RhinoDoc)
@@ -63,11 +74,14 @@ Public Class LWS_SelectedMPPanel
         Dim TB As TextBox
 
         If MassPointData.CheckMassPoint(MassPointObject, Nothing, CurrentMPData) Then
-            ' A type whose multiplier is zero marks the field red. Only DisplayClear sets the
-            ' colours back.
+            ' A type whose multiplier is zero marks the field red. The first point of a selection
+            ' otherwise sets the colours back.
             If LWS_TypeList.ReadMPTypes.GetMPMultiplier(CurrentMPData.MPType.Name) = 0 Then
                 LabelMultiplierType.ForeColor = Color.Red
                 TextBoxMassType.BackColor = Color.Red
+            ElseIf IgnoreCurrentDisplayedItem Then
+                LabelMultiplierType.ForeColor = Color.Black
+                TextBoxMassType.BackColor = SystemColors.Control
             End If
             If IgnoreCurrentDisplayedItem = False Then
                 If Not TextBoxName.Text = CurrentMPData.Name Then TextBoxName.Text = "Various"
@@ -86,6 +100,7 @@ Public Class LWS_SelectedMPPanel
                 If Not TextBoxFormula.Text = CurrentMPData.GetMassFormula Then TextBoxFormula.Text = "Various"
                 If Not TextBoxMass.Text = CurrentMPData.GetMassWithUnit(False) Then TextBoxMass.Text = "Various"
                 ' Pictures are only listed for the first point of a selection.
+                DisposePictures()
                 FLP_Pictures.Controls.Clear()
             Else
                 TextBoxName.Text = CurrentMPData.Name
@@ -103,6 +118,7 @@ Public Class LWS_SelectedMPPanel
                 TextBoxZOffsetToDeck.Text = Math.Round((TryCast(MassPointObject.Geometry, Rhino.Geometry.Point).Location.Z - LWS_DeckLayerData.GetCurrentDeckLayerData(doc).Height_OH), 2).ToString
                 TextBoxFormula.Text = CurrentMPData.GetMassFormula
                 TextBoxMass.Text = CurrentMPData.GetMassWithUnit(False)
+                DisposePictures()
                 FLP_Pictures.Controls.Clear()
                 If CurrentMPData.PictureNames.Count = 0 Then
                     TB = New TextBox

@@ -232,6 +232,11 @@ Public Class LWS_SetMassPointsParamsForm
 
         '---pictures----
         If ContainersToRefresh.Contains(FLP_Pictures) Then
+            ' The previews of picture files are disposed with their images; captured pictures stay in _NewPictures.
+            For Each OldPreview As Control In FLP_Pictures.Controls.Cast(Of Control).ToList()
+                If TypeOf OldPreview.Tag Is String Then OldPreview.BackgroundImage.Dispose()
+                OldPreview.Dispose()
+            Next
             FLP_Pictures.Controls.Clear()
             Dim InfoLabel As New Label
             InfoLabel.Width = FLP_Pictures.Width - 25
@@ -679,6 +684,8 @@ Public Class LWS_SetMassPointsParamsForm
                     Pict.Save(FullFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical, "Lightweight survey")
+                    ' A picture that could not be saved is not listed.
+                    Continue For
                 End Try
                 ' Only the bare file name is stored, relative to the model picture directory,
                 ' whereas imported pictures keep the full path they were picked from.

@@ -68,6 +68,7 @@ Public Class LWS_VisualReportForm
             Dim Mybase64 As String = "data:image/jpeg;base64," & TomKod.TomKodHtml.ImageToBase64(TheLogo, Drawing.Imaging.ImageFormat.Jpeg)
             'We add this at the beginning of the header
             HTMLContent = HTMLContent & "<img src=""" & Mybase64 & """ alt=""logo""/>"
+            TheLogo.Dispose()
         End If
 
         'add the title
@@ -103,11 +104,13 @@ Public Class LWS_VisualReportForm
     End Sub
 
     ''' <summary>
-    ''' Every navigation in the embedded browser is cancelled. Only local files inside the model
-    ''' picture directory are opened, and they open outside the form.
+    ''' Every navigation in the embedded browser but the blank page that DocumentText loads is
+    ''' cancelled. Only local files inside the model picture directory are opened, and they open
+    ''' outside the form.
     ''' </summary>
     Private Sub MyWebBrower_Navigating(sender As Object, e As System.Windows.Forms.WebBrowserNavigatingEventArgs)
         'This allows to open in standard browser clickable links
+        If e.Url IsNot Nothing AndAlso e.Url.ToString = "about:blank" Then Return
         e.Cancel = True
         ' Web links are not files, so clicking them does nothing.
         If e.Url Is Nothing OrElse Not e.Url.IsFile Then Return

@@ -29,6 +29,7 @@ Public Class LWS_WizardForm
         If (My.Computer.FileSystem.FileExists(TextBoxJpgPath.Text)) Then
             Button_ImportImage.Enabled = True
             Try
+                PictureBox_importImage.BackgroundImage?.Dispose()
                 PictureBox_importImage.BackgroundImage = System.Drawing.Image.FromFile(TextBoxJpgPath.Text)
             Catch ex As Exception
                 TextBoxJpgPath.Text = "Invalid picture"

@@ -101,6 +101,7 @@ Public Class MassPointData
             ' list shows in both.
             _PictureNames = src.PictureNames
             _MPType = src.MPType
+            _UnitType = src.UnitType
             _MassValue = src.LocalMassValue
             _AnnotationID = src.AnnotationID
         End If
@@ -198,6 +199,13 @@ Public Class MassPointData
             End If
 
 
+            ' Older data without a unit type is unitary.
+            If dict.ContainsKey("UnitType") Then
+                _UnitType = CType(CInt(dict("UnitType")), MassPointUnitType)
+            Else
+                _UnitType = MassPointUnitType.Unitary
+            End If
+
             If dict.ContainsKey("LocalMassValue") Then
                 _MassValue = CDec(dict("LocalMassValue"))
             Else
@@ -250,6 +258,7 @@ Public Class MassPointData
         dict.Set("TypeName", _MPType.Name)
         dict.Set("TypeMultiplier", _MPType.Multiplier)
         dict.Set("LocalMassValue", CSng(_MassValue))
+        dict.Set("UnitType", CInt(_UnitType))
         archive.WriteDictionary(dict)
         Return True
     End Function
@@ -374,7 +383,7 @@ Public Class MassPointData
     Public Shared Function GetModelPictureDirectoryShortName(doc As RhinoDoc) As String
 
 
-        Return My.Computer.FileSystem.GetName(RhinoDoc.ActiveDoc.Path).Remove(My.Computer.FileSystem.GetName(RhinoDoc.ActiveDoc.Path).LastIndexOf(".")) + "-Pictures"
+        Return My.Computer.FileSystem.GetName(doc.Path).Remove(My.Computer.FileSystem.GetName(doc.Path).LastIndexOf(".")) + "-Pictures"
 
     End Function
 
@@ -410,7 +419,7 @@ Public Class MassPointData
             For Each pictureName As String In _PictureNames
                 Dim oldPicturePath As String = GetPicturePath(doc, pictureName)
                 index += 1
-                Dim newPicturePath As String = IO.Path.Combine(rootPath, ToString() + ".jpg")
+                Dim newPicturePath As String = IO.Path.Combine(rootPath, ToString() + "_" + index.ToString("X2") + ".jpg")
                 ' Only a file that exists and is not already at the target is moved.
                 If IO.File.Exists(oldPicturePath) AndAlso Not Equals(oldPicturePath, newPicturePath) Then
                     'relocate
@@ -429,6 +438,9 @@ Public Class MassPointData
 
                     End Try
 
+                Else
+                    ' A picture already in place, or whose file is missing, keeps its name.
+                    relocatedPictureNames.Add(pictureName)
                 End If
 
             Next
@@ -900,7 +912,7 @@ Public Class MassPointData
 
         ' The annotation ID is cleared so the copy does not refer to the source's annotation.
         ' PictureNames goes through the setter, which builds a new list.
-        Return New MassPointData() With {.Qty = Qty, .Name = Name, .FirstDimension = FirstDimension, .SecondDimension = SecondDimension, .ThirdDimension = ThirdDimension, .DeckName = DeckName, .RoomName = RoomName, .PictureNames = PictureNames, .MPType = MPType, .LocalMassValue = LocalMassValue, .AnnotationID = Nothing}
+        Return New MassPointData() With {.Qty = Qty, .Name = Name, .FirstDimension = FirstDimension, .SecondDimension = SecondDimension, .ThirdDimension = ThirdDimension, .DeckName = DeckName, .RoomName = RoomName, .PictureNames = PictureNames, .MPType = MPType, .UnitType = UnitType, .LocalMassValue = LocalMassValue, .AnnotationID = Nothing}
 
     End Function
 
@@ -957,7 +969,7 @@ Public Class MassPointData
             doc.Objects.Delete(udLWS.AnnotationID, True)
             doc.Objects.Delete(MassPointObj.Id, True)
         End If
-        TryCast(Rhino.UI.Panels.GetPanel(LWS_ResultPanel.ID, doc), LWS_ResultPanel).UpdateResults(doc)
+        TryCast(Rhino.UI.Panels.GetPanel(LWS_ResultPanel.ID, doc), LWS_ResultPanel)?.UpdateResults(doc)
         Return Result.Success
 
     End Function

@@ -45,7 +45,7 @@ Public Class MassPointObjList
         Else
             For Each item As RhinoObject In Me
                 Dim MPData As MassPointData = MassPointData.GetMassPointData(item)
-                If LWS_TypeList.ReadMPTypes.GetMPMultiplier(MPData.MPType.Name) = 0 Then
+                If MPData IsNot Nothing AndAlso LWS_TypeList.ReadMPTypes.GetMPMultiplier(MPData.MPType.Name) = 0 Then
                     Filtered.Add(item)
                 End If
             Next
@@ -86,7 +86,7 @@ Public Class MassPointObjList
         Dim Sum As Decimal = 0
         For Each item As RhinoObject In Me
             Dim MPData As MassPointData = MassPointData.GetMassPointData(item)
-            Sum += MPData.GetMass(True)
+            If MPData IsNot Nothing Then Sum += MPData.GetMass(True)
         Next
         Return Sum
     End Function

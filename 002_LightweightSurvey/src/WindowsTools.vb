@@ -23,7 +23,9 @@ Module WindowsTools
         Dim new_bmp As New Bitmap(CInt(bmp.Width * scale_factor), CInt(bmp.Height * scale_factor))
         Dim gr As Graphics = Graphics.FromImage(new_bmp)
         gr.DrawImage(bmp, 0, 0, new_bmp.Width + 1, new_bmp.Height + 1)
-        ' The caller's variable now refers to the new bitmap.
+        gr.Dispose()
+        ' The caller's variable now refers to the new bitmap, and the original is disposed.
+        bmp.Dispose()
         bmp = new_bmp
     End Sub
 

@@ -27,7 +27,7 @@ namespace Rhino.Collections
 {
     /// <summary>
     /// Keyed values that user data writes itself with. Values keep their type through an archive: string, float,
-    /// double, short and string lists (read back as a List(Of String)).
+    /// double, short, int and string lists (read back as a List(Of String)).
     /// </summary>
     public class ArchivableDictionary
     {
@@ -45,6 +45,7 @@ namespace Rhino.Collections
         public bool Set(string key, float val) { items[key] = val; return true; }
         public bool Set(string key, double val) { items[key] = val; return true; }
         public bool Set(string key, short val) { items[key] = val; return true; }
+        public bool Set(string key, int val) { items[key] = val; return true; }
         public bool Set(string key, IEnumerable<string> val) { items[key] = val == null ? new List<string>() : val.ToList(); return true; }
 
         // Archive layout: version, name, count, then for each entry its key, a type tag and the value.
@@ -62,6 +63,7 @@ namespace Rhino.Collections
                     case float f: w.Write("float"); w.Write(f); break;
                     case double d: w.Write("double"); w.Write(d); break;
                     case short h: w.Write("short"); w.Write(h); break;
+                    case int i: w.Write("int"); w.Write(i); break;
                     case List<string> l: w.Write("strings"); w.Write(l.Count); foreach (var s in l) w.Write(s ?? ""); break;
                     default: w.Write("null"); break;
                 }
@@ -81,6 +83,7 @@ namespace Rhino.Collections
                     case "float": d.items[key] = r.ReadSingle(); break;
                     case "double": d.items[key] = r.ReadDouble(); break;
                     case "short": d.items[key] = r.ReadInt16(); break;
+                    case "int": d.items[key] = r.ReadInt32(); break;
                     case "strings":
                         var l = new List<string>();
                         for (int c = r.ReadInt32(); c > 0; c--) l.Add(r.ReadString());

@@ -103,22 +103,34 @@ Public Class DocumentCommandsTests
         Dim picture = IO.Directory.CreateDirectory(doc.Path.Replace(".3dm", "-Pictures")).FullName & "/t.png"
         Using bmp As New Bitmap(4, 4) : bmp.Save(picture) : End Using
         MassPointData.GetMassPointData(tank).PictureNames = New List(Of String) From {"t.png"}
+        Panels.ClosePanel(LWS_SelectedMPPanel.ID) ' a selection opens it
         Run("LWS_Select", doc.Objects.Last().Id.ToString() & " " & tank.Id.ToString()) ' the plan point is filtered out
         Assert.Equal({tank}, doc.Objects.GetSelectedObjects(False, False))
+        Assert.True(Panels.IsPanelVisible(LWS_SelectedMPPanel.ID))
         Dim panel = Panels.GetPanel(LWS_SelectedMPPanel.ID, doc)
         Assert.Equal("Tank|Galley|Masses Manquantes|10.00 kg|4.00, 2.00, 3.00",
                      Texts(panel, "TextBoxName", "TextBoxRoomName", "TextBoxMassType", "TextBoxMass", "TextBoxLocation"))
-        Assert.Equal(picture, Find(panel, "FLP_Pictures").Controls.OfType(Of PictureBox).Single().Tag)
+        Dim shown = Find(panel, "FLP_Pictures").Controls.OfType(Of PictureBox).Single(), image = shown.BackgroundImage
+        Assert.Equal(picture, shown.Tag)
+        ' A type left out of the list counts for nothing: shown red, until a point of a listed type alone is selected.
+        Dim pump = MP(doc, "Pump")
+        MassPointData.GetMassPointData(pump).MPType = New LWS_TypeList.MasspointType With {.Name = "Old", .Multiplier = 1}
+        pump.Select(True, True)
+        Assert.Equal(Color.Red.ToArgb(), Find(panel, "TextBoxMassType").BackColor.ToArgb())
+        Assert.Throws(Of ArgumentException)(Function() image.Width) ' the picture no longer listed is released
+        pump.Select(False, True)
+        Assert.Equal(SystemColors.Control.ToArgb(), Find(panel, "TextBoxMassType").BackColor.ToArgb())
     End Sub
 
     <Fact>
     Public Sub CsvReport()
         Dim doc = Survey(), chosen = TempDir() & "/r.csv", csv = doc.Path.Replace("ship.3dm", "LWS-Report_ship.csv")
         MassPointData.GetMassPointData(MP(doc, "Tank")).MPType = New LWS_TypeList.MasspointType With {.Name = "Old", .Multiplier = -1}
+        MassPointData.GetMassPointData(MP(doc, "Tank")).Name = "Tank; ""B"""
         Run("-LWS_CsvReport")
         Dim text = IO.File.ReadAllText(csv).Replace(vbNewLine, "/")
         Assert.Contains("Masses en Trop/Deck;Name;Room;Mass;X;Y;Z;Pictures;//Deck A;Pump;Galley;25.00 kg;1;2;3;", text)
-        Assert.Contains("Wrong MassPoint type/Type;Deck;Name;Room;Mass;X;Y;Z;Pictures;//Old;Deck A;Tank;", text)
+        Assert.Contains("Wrong MassPoint type/Type;Deck;Name;Room;Mass;X;Y;Z;Pictures;//Old;Deck A;""Tank; """"B"""""";Galley;", text)
         Assert.Contains("GLOBAL RESULTS/Name;Mass;X;Y;Z;//Total;20 kg;-0.25;2;3.75;", text)
         IO.File.Delete(csv)
         WhenFormShows(Function(f) f.Text = "Save csv report as", Sub(f)
@@ -130,6 +142,8 @@ Public Class DocumentCommandsTests
         Answer("Save csv report as", "Cancel")
         Run("LWS_CsvReport")
         Assert.True(IO.File.Exists(csv))
+        NewDoc() ' never saved: no folder beside the model
+        Assert.Contains("LWS- Csv report canceled: the model is not saved", Run("-LWS_CsvReport"))
     End Sub
 
     <Fact>
@@ -141,6 +155,8 @@ Public Class DocumentCommandsTests
         Click(Panels.GetPanel(LWS_DeckSelectionPanel.ID, doc), "Upper")
         Assert.Equal({"Deck B", "Mass Points", "Mass Points::Upper"}, doc.Layers.Where(Function(l) l.IsVisible).Select(Function(l) l.FullPath))
         Assert.Equal("Deck B|Upper|5 kg", doc.Layers.CurrentLayer.Name & "|" & Texts(results, "LabelCurrentDeckName", "LabelDeckGeneralMasses"))
+        Answer("LWS_Error", "OK") ' a document without decks has no deck to show: told, not thrown
+        LWS_DeckLayerData.UpdateDisplayFromDeck(NewDoc())
     End Sub
 
     <Fact>

@@ -145,15 +145,34 @@ Public Class MassPointTests
 
     <Fact>
     Public Sub MoveAndDuplicateMassPoint()
-        Dim doc = Survey()
-        MassPointData.GetExistingMassPoints(doc).Single().Select(True, True)
+        Dim doc = Survey(), seat = MassPointData.GetExistingMassPoints(doc).Single()
+        MassPointData.GetMassPointData(seat).UnitType = MassPointData.MassPointUnitType.LineicMeters
+        seat.Select(True, True)
         WhenFormShows(Of LWS_GetLocationForm)(Sub(f) Click(f, "PictureBoxPickLineCenter"))
         Printed(Sub() Click(Panel(LWS_MagicToolBarPanel.ID), "PictureBoxMoveMP"), New UserAtPrompt("0,0,0", "4000,0,0")) ' picked in plan
         Dim moved = MassPointData.GetExistingMassPoints(doc).Single()
         Assert.Equal(New Point3d(2000, 0, 3), CType(moved.Geometry, Rhino.Geometry.Point).Location)
         Assert.Equal(4D, MassPointData.GetMassPointData(moved).FirstDimension)
+        Assert.Equal(MassPointData.MassPointUnitType.LineicMeters, MassPointData.GetMassPointData(moved).UnitType)
         Printed(Sub() MassPointData.MassPointObjRelocate(doc, True), New UserAtPrompt("7,7,3"))
         Assert.Equal(2, MassPointData.GetExistingMassPoints(doc).Count)
         Assert.Equal("2", Find(Panel(LWS_ResultPanel.ID), "LabelGlobalMassPtQty").Text)
+    End Sub
+
+    <Fact>
+    Public Sub MassSumsAndTypeFilterSkipObjectsWithoutMassPointData()
+        Dim doc = Survey(), seat = MassPointData.GetExistingMassPoints(doc).Single()
+        Dim list As New MassPointObjList From {seat, doc.Objects.Find(doc.Objects.AddPoint(New Point3d(1, 1, 3), New Rhino.DocObjects.ObjectAttributes))}
+        Assert.Equal(12.5D, list.GetMassSum())
+        Assert.Empty(list.FilterByMassType(""))
+    End Sub
+
+    <Fact>
+    Public Sub RelocatedPicturesKeepTheNamesOfThoseNotMoved()
+        Dim doc = Survey(), data = MassPointData.GetMassPointData(MassPointData.GetExistingMassPoints(doc).Single())
+        data.PictureNames = New List(Of String) From {"gone.jpg"}
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)) ' searched for a missing picture, as on the desktop
+        data.RelocatePictures(doc)
+        Assert.Equal({"gone.jpg"}, data.PictureNames)
     End Sub
 End Class

@@ -70,8 +70,15 @@ Public Class PlugInLoadTests
         CType(Panels.GetPanel(LWS_DeckSelectionPanel.ID, Nothing), LWS_DeckSelectionPanel).RefreshDisplay()
         Panels.OpenPanel(LWS_ResultPanel.ID)
         Dim results = CType(Panels.GetPanel(LWS_ResultPanel.ID, Nothing), Control)
+        ' The stored display of both centres of gravity is restored on the cleared boxes.
+        CType(Find(results, "CheckBoxDeckGeneralMasses"), CheckBox).Checked = False
+        CType(Find(results, "CheckBoxProjectGlobalMasses"), CheckBox).Checked = False
+        PlugIn.Settings.SetBool("MustDisplayDeckGCenter", True) : PlugIn.Settings.SetBool("MustDisplayProjectGCenter", True)
 
         Assert.DoesNotContain("Unable to load", Run("Open", doc.Path))
+        Dim boxes = {"CheckBoxDeckGeneralMasses", "CheckBoxProjectGlobalMasses"}.Select(Function(n) CType(Find(results, n), CheckBox).Checked).ToArray()
+        PlugIn.Settings.SetBool("MustDisplayDeckGCenter", False) : PlugIn.Settings.SetBool("MustDisplayProjectGCenter", False)
+        Assert.Equal({True, True}, boxes)
         Dim opened = RhinoDoc.ActiveDoc
         Assert.Contains(opened.Views.ActiveView.DrawnItems, Function(d) d.Text = "Lightweight Survey - " & PlugIn.Version)
         Assert.True(opened.Layers.FindByFullPath("Mass Points::Deck C", -1) >= 0)
@@ -96,7 +103,9 @@ Public Class PlugInLoadTests
     Public Sub MassPointsAndDecksSurviveSaveAndOpen()
         Dim doc = NewDoc("survey.3dm")
         AddDeck(doc, "Deck B", New Point3d(5, 6, 7), "Galley", "Mess")
-        AddMassPoint(doc, "Deck B", "Masses Manquantes", -1, "Crane", "Mess", 3.25D, 4D, New Point3d(8, 9, 7))
+        With MassPointData.GetMassPointData(AddMassPoint(doc, "Deck B", "Masses Manquantes", -1, "Crane", "Mess", 3.25D, 4D, New Point3d(8, 9, 7)))
+            .UnitType = MassPointData.MassPointUnitType.SquareMeters : .FirstDimension = 2D : .SecondDimension = 3D
+        End With
         doc.Save()
         NewDoc()
         Dim opened = RhinoDoc.Open(doc.Path, False)
@@ -106,6 +115,8 @@ Public Class PlugInLoadTests
         Dim mp = MassPointData.GetMassPointData(MassPointData.GetExistingMassPoints(opened).Single())
         Assert.Equal({"Deck B", "Crane", "Mess", "Masses Manquantes"}, {mp.DeckName, mp.Name, mp.RoomName, mp.MPType.Name})
         Assert.Equal({3.25D, 4D, -1D}, {mp.LocalMassValue, mp.Qty, mp.MPType.Multiplier})
+        Assert.Equal(MassPointData.MassPointUnitType.SquareMeters, mp.UnitType)
+        Assert.Equal(-78D, mp.GetMass(True))
     End Sub
 
     ''' <summary>The types, quick values and settings are shared by the run: they are put back at the end.</summary>
@@ -118,6 +129,7 @@ Public Class PlugInLoadTests
         Dim types = LWS_TypeList.ReadMPTypes(), quick = LWS_QuickValues.ReadMPQuickValues("test")
         Dim logo = Path.Combine(TempDir(), "logo.png")
         Call New Bitmap(8, 8).Save(logo)
+        Dim removeInItsBox = False
         WhenFormShows(Function(f) f.Text = "Options",
             Sub(f)
                 CType(Find(f, "NumericUpDownAnnotHeight"), NumericUpDown).Value = 42
@@ -127,9 +139,12 @@ Public Class PlugInLoadTests
                 page.ReportLogoPath = logo
                 CType(Find(f, "TabControlOpt"), TabControl).SelectedIndex = 1
                 CType(Find(f, "ListViewMPTypes"), ListView).Items(0).Selected = True
+                removeInItsBox = Find(f, "ButtonRemoveMassType").Right <= Find(f, "GroupBoxMassesTypes").ClientSize.Width
                 Click(f, "ButtonRemoveMassType")
                 Answer("New QuickMasses", "OK", "77")
                 Click(f, "ButtonAddMPQuickMasses")
+                Answer("New QuickOffset", "Cancel")
+                Click(f, "ButtonAddMPQuickOffset")
                 Click(f, "OK")
             End Sub)
         Try
@@ -138,6 +153,8 @@ Public Class PlugInLoadTests
             Assert.Equal({page.ExcessMassColor, page.MissingMassColor}, {s.GetColor("LWS_Setting_ExcessMassColor", Color.Empty), s.GetColor("LWS_Setting_MissingMassColor", Color.Empty)})
             Assert.Equal(types.Items.Skip(1), LWS_TypeList.ReadMPTypes().Items)
             Assert.Contains(77.0, LWS_QuickValues.ReadMPQuickValues("test").QuickMasses)
+            Assert.DoesNotContain(0.0, LWS_QuickValues.ReadMPQuickValues("test").QuickOffsets)
+            Assert.True(removeInItsBox)
             Assert.Contains("Refreshing display and results... Success", output)
         Finally
             For i = 0 To keys.Length - 1

@@ -124,6 +124,9 @@ Public Class ProjectSetupTests
         PickFile(Picture()) ' a cancelled length keeps the scale, a cancelled layer name ends the cutting
         Assert.Contains("Scale factor: 1", Run("LWS_ImportPictureDoc", "0,0,0", "100,0,0", "Cancel", "0,0,0", "300,300,0"))
         Assert.Equal(2, doc.Objects.Count())
+        PickFile(Picture()) ' a rectangle off the picture cuts nothing
+        Assert.Contains("LWS_ImportPictureDoc: Success", Run("LWS_ImportPictureDoc", "0,0,0", "100,0,0", "50", "200,200,0", "300,300,0", "Off", "Cancel"))
+        Assert.Equal(2, doc.Objects.Count())
     End Sub
 
     ''' <summary>The skin installer runs with the host's Install keys in a temp Mono registry, under a temp HOME.</summary>

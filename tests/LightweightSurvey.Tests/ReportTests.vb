@@ -42,6 +42,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub VisualReportShowsLogoTablesAndGalleries()
+        AddMassPoint(RhinoDoc.ActiveDoc, "Deck A", "Masses en Trop", 1, "Fan & <Co>", "Galley", 1D, 1D, New Point3d(3, 2, 0))
         Dim html As String = Nothing
         WhenFormShows(Of LWS_VisualReportForm)(
             Sub(report)
@@ -54,6 +55,7 @@ Public Class ReportTests
         Assert.Contains("<caption>Masses en Trop</caption>", html)
         Assert.Contains("<caption>GLOBAL RESULTS</caption>", html)
         Assert.Contains("<td>Pump</td>", html)
+        Assert.Contains("<td>Fan &amp; &lt;Co&gt;</td>", html)
         ' One capture (Deck B has no mass point) and the two pictures, captioned.
         Assert.Equal(3, html.Split({"<figure"}, StringSplitOptions.None).Length - 1)
         Assert.Equal(2, html.Split({"<figcaption>"}, StringSplitOptions.None).Length - 1)

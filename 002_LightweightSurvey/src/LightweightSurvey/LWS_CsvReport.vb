@@ -123,8 +123,13 @@ Public Class LWS_CsvReport
 
 
         Dim data = DatasetConverters.DataSetToCsv(MassPointData.CreateDataReport(doc, True), ";")
-        Dim defaut_path = System.IO.Path.GetDirectoryName(doc.Path)
+        ' A model never saved has no folder to write the report beside it.
+        Dim defaut_path = If(String.IsNullOrEmpty(doc.Path), Nothing, System.IO.Path.GetDirectoryName(doc.Path))
         If mode = RunMode.Scripted Then
+            If defaut_path Is Nothing Then
+                RhinoApp.WriteLine("LWS- Csv report canceled: the model is not saved")
+                Return Commands.Result.Failure
+            End If
             Dim f = System.IO.Path.Combine(defaut_path, "LWS-Report_" & doc.Name.Replace(".3dm", ".csv"))
             System.IO.File.WriteAllText(f, data)
             Return Commands.Result.Success
@@ -138,8 +143,12 @@ Public Class LWS_CsvReport
                 .Title = "Save csv report as"}
             Dim f As String
             ' Cancelling the dialog does not abort the command: the report is still written to the
-            ' default path.
+            ' default path, when the model is saved.
             If Not (dlg.ShowDialog(RhinoWindows.RhinoWinApp.MainWindow) = System.Windows.Forms.DialogResult.OK) Then
+                If defaut_path Is Nothing Then
+                    RhinoApp.WriteLine("LWS- Csv report canceled: the model is not saved")
+                    Return Commands.Result.Cancel
+                End If
                 f = System.IO.Path.Combine(defaut_path, "LWS-Report_" & doc.Name.Replace(".3dm", ".csv"))
             Else
                 f = dlg.FileName

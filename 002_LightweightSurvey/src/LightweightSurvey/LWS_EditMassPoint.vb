@@ -79,10 +79,10 @@ Public Class LWS_EditMassPoint
         MassPointData.AddMassPointObject(doc, LWS_SetMassPointsParamsForm1.EditedMassPointData, MPLocation, DeckLayerData.MassPointLayerIndex(doc))
 
         Dim LWS_ResultPanel1 As LWS_ResultPanel = TryCast(Panels.GetPanel(LWS_ResultPanel.ID, doc), LWS_ResultPanel)
-        LWS_ResultPanel1.UpdateResults(doc)
+        LWS_ResultPanel1?.UpdateResults(doc)
 
         Dim LWS_SelectedMPPanel1 As LWS_SelectedMPPanel = TryCast(Panels.GetPanel(LWS_SelectedMPPanel.ID, doc), LWS_SelectedMPPanel)
-        LWS_SelectedMPPanel1.UpdateDisplayFromMassPoint(MassPointData.GetSelectedMassPoints(doc), doc)
+        LWS_SelectedMPPanel1?.UpdateDisplayFromMassPoint(MassPointData.GetSelectedMassPoints(doc), doc)
 
         Return Result.Success
     End Function

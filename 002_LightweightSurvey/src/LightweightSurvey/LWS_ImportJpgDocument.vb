@@ -159,9 +159,9 @@ Public Class LWS_ImportJpgDocument
             Dim tmp = doc.Objects.AddBrep(bbrep)
             Dim attrimage = obj.Attributes
             attrimage.LayerIndex = idx
-            ' Only the first trimmed piece is added to the document.
+            ' Only the first trimmed piece is added to the document; a rectangle off the picture adds none.
             Dim b = obj_geo.Trim(bbrep, 0.001)
-            doc.Objects.Add(b(0), attrimage)
+            If b.Length > 0 Then doc.Objects.Add(b(0), attrimage)
             doc.Objects.Delete(tmp, True)
         Loop
         PopUp.Close()

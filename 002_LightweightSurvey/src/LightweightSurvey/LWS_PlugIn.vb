@@ -244,6 +244,9 @@ Namespace LightweightSurvey
             ' Modal: the command waits here until the report is closed, then always returns
             ' Success.
             report.ShowDialog(RhinoWindows.RhinoWinApp.MainWindow)
+            report.Dispose()
+            Captures.ForEach(Sub(c) c.Dispose())
+            ProjectPicktures.ForEach(Sub(p) p.Dispose())
             Return Result.Success
         End Function
     End Class

@@ -105,6 +105,7 @@ Public Class LWS_Select
                                                                         "Which MassPoint do you want to select?",
                                                                         AnnotationText, False, -1, False, 120, 0.0)
             LWS_SelectChoicesForm1.ShowDialog(RhinoWinApp.MainWindow)
+            LWS_SelectChoicesForm1.Dispose()
 
             If LWS_SelectChoicesForm1.ResultStatus = LWS_SelectChoicesForm.GOF_Result.Failure Then
                 Return Result.Failure
