@@ -234,7 +234,7 @@ Public Class LWS_SetMassPointsParamsForm
         If ContainersToRefresh.Contains(FLP_Pictures) Then
             ' The previews of picture files are disposed with their images; captured pictures stay in _NewPictures.
             For Each OldPreview As Control In FLP_Pictures.Controls.Cast(Of Control).ToList()
-                If TypeOf OldPreview.Tag Is String Then OldPreview.BackgroundImage.Dispose()
+                If TypeOf OldPreview.Tag Is String Then OldPreview.BackgroundImage?.Dispose()
                 OldPreview.Dispose()
             Next
             FLP_Pictures.Controls.Clear()
