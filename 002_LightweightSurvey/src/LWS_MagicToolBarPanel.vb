@@ -236,7 +236,7 @@ Public Class LWS_MagicToolBarPanel
         Doc.Views.ActiveView.Redraw()
         Rhino.UI.Panels.OpenPanel(LWS_ResultPanel.ID)
         ' Passing Nothing empties the selected mass point panel to match the cleared selection.
-        TryCast(Rhino.UI.Panels.GetPanel(LWS_SelectedMPPanel.ID, Doc), LWS_SelectedMPPanel).UpdateDisplayFromMassPoint(Nothing, Doc)
+        TryCast(Rhino.UI.Panels.GetPanel(LWS_SelectedMPPanel.ID, Doc), LWS_SelectedMPPanel)?.UpdateDisplayFromMassPoint(Nothing, Doc)
         SendKeys.SendWait("{ESC}")
     End Sub
 
