@@ -36,7 +36,7 @@ namespace BriveRo
             {
                 _capture.Stop();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
             }
         }
@@ -62,7 +62,7 @@ namespace BriveRo
                             previous?.Dispose();
                         }));
                     }
-                    catch (Exception ex)
+                    catch (Exception)
                     {
                     }
                 }
@@ -72,8 +72,6 @@ namespace BriveRo
         public CameraControl(int CamIndex = 0)
         {
             Load += CameraControl_Load;
-            this.CamIndex = 0;
-            CaptureOnGoing = false;
             this.CamIndex = CamIndex;
             // This call is required by the designer.
             InitializeComponent();
@@ -103,13 +101,11 @@ namespace BriveRo
             // Inset by 5 px on each side, so the 67 px shutter becomes a 57 px circle and the 48
             // px swap button a 38 px circle.
             GP.AddEllipse(5, 5, PictureBoxTakePhoto.Width - 10, PictureBoxTakePhoto.Height - 10);
-            var GPRegion = new Region(GP);
-            PictureBoxTakePhoto.Region = GPRegion;
+            PictureBoxTakePhoto.Region = new Region(GP);
 
             var GP2 = new GraphicsPath();
             GP2.AddEllipse(5, 5, PictureBoxChangeCamera.Width - 10, PictureBoxChangeCamera.Height - 10);
-            var GPRegion2 = new Region(GP2);
-            PictureBoxChangeCamera.Region = GPRegion2;
+            PictureBoxChangeCamera.Region = new Region(GP2);
         }
 
         public event EventHandler PhotoTaken;
