@@ -30,7 +30,7 @@ namespace BriveRo.Tests
         private static void Click(PictureBox box) =>
             typeof(Control).GetMethod("OnClick", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(box, new object[] { EventArgs.Empty });
 
-        // Pumps the message loop (the camera's frames come on a WinForms timer) until the feed shows `color`.
+        // Pumps the message loop (each frame is shown on the UI thread) until the feed shows `color`.
         private static Bitmap WaitForFeed(CameraControl camera, Color color)
         {
             var watch = Stopwatch.StartNew();
