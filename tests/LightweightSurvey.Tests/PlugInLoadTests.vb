@@ -2,13 +2,13 @@ Imports System.IO
 Imports LightweightSurvey.LightweightSurvey
 Imports Rhino.UI
 
-''' <summary>Issue 5: the plug-in joined to the host.</summary>
+''' <summary>The plug-in joined to the host.</summary>
 Public Class PlugInLoadTests
     ''' <summary>
     ''' In an app domain of its own, as in the example host: the run's plug-in stays registered. With no licence stored,
     ''' the load asks for one in the licence dialog: a pair typed there is stored, then checked, and the check refuses as
     ''' the server can't be reached; Cancel refuses and stores nothing. A refused load runs no weekly update check, which
-    ''' runs only after a passed check (issue 6), and its commands stay unknown.
+    ''' runs only after a passed check, and its commands stay unknown.
     ''' </summary>
     <Theory>
     <InlineData("OK", "LightWeight Survey 1.x: unable to check the licence, the SelteRen licence server can't be reached.", "TEST00-TEST00-TEST00-TEST00 someone@test.example")>
@@ -125,7 +125,8 @@ Public Class PlugInLoadTests
         NewDoc()
         Dim s = PlugIn.Settings, page = CType(New LWSOptionsPage().PageControl, LWS_OptionsControl)
         Dim keys = {"LWS_Setting_AnnotationHeight", "LWS_Setting_ZoneHelperSize", "LWS_Setting_AnnotationText", "LWS_Setting_HelperOkButtonLoc", "LWS_Setting_ReportLogo"}
-        Dim before = keys.Zip({"15", "50", "%NAME% / %MASS%", "BottomRight", ""}, Function(k, d) s.GetString(k, d)).ToArray()
+        Dim defaultLogo = Path.Combine(Path.GetDirectoryName(PlugIn.Assembly.Location), "Logo.png")
+        Dim before = keys.Zip({"15", "50", "%NAME% / %MASS%", "BottomRight", defaultLogo}, Function(k, d) s.GetString(k, d)).ToArray()
         Dim types = LWS_TypeList.ReadMPTypes(), quick = LWS_QuickValues.ReadMPQuickValues("test")
         Dim logo = Path.Combine(TempDir(), "logo.png")
         Call New Bitmap(8, 8).Save(logo)
