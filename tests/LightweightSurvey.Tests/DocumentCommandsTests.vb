@@ -1,7 +1,7 @@
 Imports LightweightSurvey.LightweightSurvey
 Imports Rhino.UI
 
-''' <summary>Issue 7: the document commands, panels and display overlay.</summary>
+''' <summary>The document commands, panels and display overlay.</summary>
 Public Class DocumentCommandsTests
     ''' <summary>Saved and opened again, panels open: Deck A (10,5,3): Pump +25, Tank -10 kg, a plan point; Upper (0,0,6, on layer Deck B): Seat +5 kg.</summary>
     Private Function Survey(ParamArray panelIds As Guid()) As RhinoDoc

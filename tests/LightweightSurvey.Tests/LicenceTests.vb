@@ -1,6 +1,6 @@
 Imports LightweightSurvey.LightweightSurvey
 
-''' <summary>Issue 6: the vendor licence code. Every check ends refused or "unable to check": no server is reached.</summary>
+''' <summary>The vendor licence code. Every check ends refused or "unable to check": no server is reached.</summary>
 Public Class LicenceTests
     Private Const Key As String = "TEST00-TEST00-TEST00-TEST00"
 

@@ -1,7 +1,7 @@
 Imports Rhino.DocObjects
 Imports LightweightSurvey.LightweightSurvey
 
-''' <summary>Issue 8: setting up a project: options, decks, picture import, wizard.</summary>
+''' <summary>Setting up a project: options, decks, picture import, wizard.</summary>
 Public Class ProjectSetupTests
     ''' <summary>Picks the file in the next file dialog (once its thumbnails are done, or Mono hangs).</summary>
     Private Shared Sub PickFile(path As String)

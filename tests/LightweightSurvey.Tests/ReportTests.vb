@@ -1,7 +1,7 @@
 Imports System.IO
 Imports NPOI.XSSF.UserModel
 
-''' <summary>Issue 10: LWS_VisualReport and the exports from its menu.</summary>
+''' <summary>LWS_VisualReport and the exports from its menu.</summary>
 Public Class ReportTests
     Private ReadOnly PicDir As String
 
