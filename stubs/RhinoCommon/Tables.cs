@@ -139,7 +139,7 @@ namespace Rhino.DocObjects.Tables
             return obj.SetSelected(select, persistentSelect);
         }
 
-        /// <summary>Deselects every object; raises RhinoDoc.DeselectAllObjects with the number deselected.</summary>
+        /// <summary>Deselects every object, persistent selections aside when asked; raises RhinoDoc.DeselectAllObjects and returns the number deselected.</summary>
         public int UnselectAll(bool ignorePersistentSelections)
         {
             int count = 0;

@@ -70,7 +70,7 @@ namespace Rhino.UI
     public static class Dialogs
     {
         public static ShowMessageResult ShowMessage(string message, string title, ShowMessageButton buttons, ShowMessageIcon icon) =>
-            (ShowMessageResult)(int)MessageBox.Show(message, title, (MessageBoxButtons)(int)buttons, (MessageBoxIcon)(int)icon);
+            (ShowMessageResult)MessageBox.Show(message, title, (MessageBoxButtons)buttons, (MessageBoxIcon)icon);
 
         public static DialogResult ShowSemiModal(Form form) => form.ShowDialog();
 
