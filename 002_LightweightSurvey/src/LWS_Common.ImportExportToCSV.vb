@@ -100,7 +100,7 @@ Module DatasetConverters
         Return sb.ToString()
     End Function
 
-    ' This function returns a myCsv version of a Project DataSet. Every Datable within the dataset will be returned as one block of text starting by the DataTable name followed by the headers and then the values
+    ' This function returns a CSV version of a Project DataSet. Every Datable within the dataset will be returned as one block of text starting by the DataTable name followed by the headers and then the values
     ' separated by the user defined separator (Coma/SemiColon).
     Function DataSetToCsv(ByVal MySet As DataSet, ByVal Separator As String) As String
 
@@ -189,7 +189,7 @@ Module DatasetConverters
 
             ' Creating the special style of areheader lines
             Dim highlighted As NPOI.XSSF.UserModel.XSSFCellStyle = workbook.CreateCellStyle()
-            highlighted.FillForegroundColor = 44
+            highlighted.FillForegroundColor = IndexedColors.PaleBlue.Index
             highlighted.FillPattern = FillPattern.SolidForeground
             highlighted.Alignment = HorizontalAlignment.Center
             highlighted.VerticalAlignment = VerticalAlignment.Center
@@ -221,7 +221,7 @@ Module DatasetConverters
 
             ' Creating the special style of footer lines
             Dim HighLight2 As NPOI.XSSF.UserModel.XSSFCellStyle = workbook.CreateCellStyle()
-            HighLight2.FillForegroundColor = 22
+            HighLight2.FillForegroundColor = IndexedColors.Grey25Percent.Index
             HighLight2.FillPattern = FillPattern.SolidForeground
             HighLight2.Alignment = HorizontalAlignment.Center
             HighLight2.VerticalAlignment = VerticalAlignment.Center
@@ -251,8 +251,8 @@ Module DatasetConverters
                             CellData.SetCellType(CellType.Formula)
                             Dim FirstLinkPlaced As Boolean = False
 
-                            For CellMaxMergeCount As Integer = 0 To LinkList.Count - 1
-                                Dim myLink As String = LinkList.Item(CellMaxMergeCount)
+                            For LinkIndex As Integer = 0 To LinkList.Count - 1
+                                Dim myLink As String = LinkList.Item(LinkIndex)
                                 If My.Computer.FileSystem.FileExists(myLink) Then
                                     Dim name As String = My.Computer.FileSystem.GetFileInfo(myLink).Name
                                     ' The first existing picture's link goes in the data row's own cell.
@@ -283,12 +283,12 @@ Module DatasetConverters
                                         ' Fills the added row with bordered blank cells so the
                                         ' grid stays unbroken, and puts the link only in the
                                         ' picture column.
-                                        For BlankCellCreator As Integer = 0 To myTable.Columns.Count - 1
-                                            Dim TempCell As ICell = DataRow2.CreateCell(BlankCellCreator)
+                                        For ColumnIndex As Integer = 0 To myTable.Columns.Count - 1
+                                            Dim TempCell As ICell = DataRow2.CreateCell(ColumnIndex)
                                             TempCell.CellStyle = classic
                                             DataRow2.Height = 300
 
-                                            If BlankCellCreator = myColumn.Ordinal Then
+                                            If ColumnIndex = myColumn.Ordinal Then
                                                 TempCell.SetCellFormula(formulaSB.ToString)
                                             Else
                                                 TempCell.SetCellType(CellType.Blank)

@@ -39,10 +39,8 @@ Module LWS_Common
     End Sub
 
     Public Sub SetLWSPanelsEnabledStatus(Status As Boolean, doc As RhinoDoc)
-        Dim PanelType = GetType(LWS_SelectedMPPanel)
         Dim dialog As LWS_SelectedMPPanel = TryCast(Rhino.UI.Panels.GetPanel(LWS_SelectedMPPanel.ID, doc), LWS_SelectedMPPanel)
 
-        Dim PanelType2 = GetType(LWS_ResultPanel)
         Dim dialog2 As LWS_ResultPanel = TryCast(Rhino.UI.Panels.GetPanel(LWS_ResultPanel.ID, doc), LWS_ResultPanel)
 
         ' Panels that GetPanel does not return are skipped.
@@ -101,8 +99,8 @@ Module LWS_Common
         Dim pt As Rhino.Geometry.Point = Nothing
         Dim MPdata As MassPointData = Nothing
 
-        ' A result of 0 rejects the object, and the text is then empty.
-        If MassPointData.CheckMassPoint(MassPointObject, pt, MPdata) = 0 Then
+        ' An Error result rejects the object, and the text is then empty.
+        If MassPointData.CheckMassPoint(MassPointObject, pt, MPdata) = MassPointData.MassPointStatus.Error Then
             Return ""
         End If
 

@@ -197,9 +197,9 @@ Imports System.IO
             Try
                 Dim BinaryFormatter As New BinaryFormatter
                 BinaryFormatter.Binder = New QuickValuesBinder
-                Dim FilteredList As LWS_QuickValues = BinaryFormatter.Deserialize(Sream)
+                Dim QuickValues As LWS_QuickValues = BinaryFormatter.Deserialize(Sream)
                 Sream.Close()
-                Return FilteredList
+                Return QuickValues
             Catch ex As Exception
                 Sream.Close()
                 MsgBox("ReadMPQuickDefaultValues() failed, resquested by " & sender)

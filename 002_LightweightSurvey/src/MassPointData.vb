@@ -672,12 +672,12 @@ Public Class MassPointData
         global_results_tbl.Columns.Add("X", GetType(String))
         global_results_tbl.Columns.Add("Y", GetType(String))
         global_results_tbl.Columns.Add("Z", GetType(String))
-        Dim result3 As Rhino.Commands.Result
+        Dim GCenterResult As Rhino.Commands.Result
 
 
-        result3 = existingMassPointObjList.GetGCenterLocation(guessed_loc, doc)
+        GCenterResult = existingMassPointObjList.GetGCenterLocation(guessed_loc, doc)
 
-        If result3 = Rhino.Commands.Result.Success Then
+        If GCenterResult = Rhino.Commands.Result.Success Then
             global_results_tbl.Rows.Add("Total", existingMassPointObjList.GetMassSumWithUnit, Math.Round(guessed_loc.X, 3), Math.Round(guessed_loc.Y, 3), Math.Round(guessed_loc.Z, 3))
         Else
             global_results_tbl.Rows.Add("Total", existingMassPointObjList.GetMassSumWithUnit, "ERROR", "ERROR", "ERROR")
@@ -766,7 +766,7 @@ Public Class MassPointData
         ' to that deck's layer. False is still returned, so this call gives no location.
         If deckLayer Is Nothing Then
 
-            Dim resDecation As String = ""
+            Dim SelectedDeckName As String = ""
             Dim CurrentDeckLayerData = LWS_DeckLayerData.GetCurrentDeckLayerData(doc)
             If CurrentDeckLayerData Is Nothing Then
                 Return False
@@ -774,22 +774,22 @@ Public Class MassPointData
 
             ' In VB, Nothing equals "", so cancelling the list box shows it again until a deck is
             ' picked.
-            While resDecation = ""
-                resDecation = Rhino.UI.Dialogs.ShowListBox("MassPoint Deck could not be found", "Select a deck for " & LWS_Common.GetAnnotationText(MassPointObj, plugin, doc), LWS_DeckLayerData.GetDecksAsStrings(doc), CurrentDeckLayerData.DeckName)
+            While SelectedDeckName = ""
+                SelectedDeckName = Rhino.UI.Dialogs.ShowListBox("MassPoint Deck could not be found", "Select a deck for " & LWS_Common.GetAnnotationText(MassPointObj, plugin, doc), LWS_DeckLayerData.GetDecksAsStrings(doc), CurrentDeckLayerData.DeckName)
             End While
 
-            MP_ud.DeckName = resDecation
+            MP_ud.DeckName = SelectedDeckName
             MP_ud.WriteToObject(MassPointObj)
 
             LWS_Common.SetLWSLayers("GetTrueLocation()", doc)
-            Dim newindex As Integer = doc.Layers.FindByFullPath("Mass Points::" & resDecation, -1)
+            Dim newindex As Integer = doc.Layers.FindByFullPath("Mass Points::" & SelectedDeckName, -1)
             If newindex = -1 Then
                 ' Nothing converts to False for this Boolean function.
                 Return Nothing
             Else
                 MassPointObj.Attributes.LayerIndex = newindex
                 MassPointObj.CommitChanges()
-                Rhino.RhinoApp.WriteLine("Updating MassPoint's deck: " & resDecation)
+                Rhino.RhinoApp.WriteLine("Updating MassPoint's deck: " & SelectedDeckName)
             End If
             Return False
         End If

@@ -101,13 +101,13 @@ Public Class MassPointObjList
     End Function
 
     Public Function GetGCenterLocation(ByRef Location As Point3d, ByVal doc As RhinoDoc) As Result
-        Dim T1 = Me.GetMassSum
+        Dim MassSum = Me.GetMassSum
         Dim Tox As Double = 0
         Dim Toy As Double = 0
         Dim Toz As Double = 0
 
         ' A zero total would divide by zero below, so that case returns Failure at the origin.
-        If T1 <> 0 Then
+        If MassSum <> 0 Then
             For Each item As RhinoObject In Me
                 Dim MPData = MassPointData.GetMassPointData(item)
                 Dim Pt = New Point3d
@@ -119,9 +119,9 @@ Public Class MassPointObjList
                 Toy = Toy + (Pt.Y * Convert.ToDouble(MPData.GetMass(True)))
                 Toz = Toz + (Pt.Z * Convert.ToDouble(MPData.GetMass(True)))
             Next
-            Tox = Tox / Convert.ToDouble(T1)
-            Toy = Toy / Convert.ToDouble(T1)
-            Toz = Toz / Convert.ToDouble(T1)
+            Tox = Tox / Convert.ToDouble(MassSum)
+            Toy = Toy / Convert.ToDouble(MassSum)
+            Toz = Toz / Convert.ToDouble(MassSum)
             Location = New Point3d(Tox, Toy, Toz)
             Return Result.Success
         Else
