@@ -157,21 +157,21 @@ Module LwsUtilities
             Dim MiddleCurrentPoint As New Point3d(Line.FromX, Line.FromY, 0)
             ' Only DynamicDraw is wired to this handler, so e is always GetPointDrawEventArgs
             ' here.
-            Dim I As Rhino.Input.Custom.GetPointDrawEventArgs = TryCast(e, Rhino.Input.Custom.GetPointDrawEventArgs)
+            Dim DrawArgs As Rhino.Input.Custom.GetPointDrawEventArgs = TryCast(e, Rhino.Input.Custom.GetPointDrawEventArgs)
             ' we want to make sure the point is visible and not buried in the surface
-            I.Display.DepthMode = Rhino.Display.DepthMode.AlwaysInFront
+            DrawArgs.Display.DepthMode = Rhino.Display.DepthMode.AlwaysInFront
             If _DisplayHelper = True Then
                 ' draw a line to the center of screen
-                I.Display.DrawLine(pt0, MiddleCurrentPoint, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(pt0, MiddleCurrentPoint, System.Drawing.Color.DarkRed)
                 ' Draw a point in the middle of the line
                 Dim ln As New Rhino.Geometry.Line(pt0, MiddleCurrentPoint)
-                I.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
             Else
                 ' draw a line to the current point
-                I.Display.DrawLine(pt0, I.CurrentPoint, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(pt0, DrawArgs.CurrentPoint, System.Drawing.Color.DarkRed)
                 ' Draw a point in the middle of the line
-                Dim ln As New Rhino.Geometry.Line(pt0, I.CurrentPoint)
-                I.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
+                Dim ln As New Rhino.Geometry.Line(pt0, DrawArgs.CurrentPoint)
+                DrawArgs.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
             End If
         End Sub
 
@@ -241,35 +241,35 @@ Module LwsUtilities
             Dim Loc As System.Drawing.Point = view.ActiveViewport.ScreenToClient(MiddleScreenScreenLocation)
             Dim Line As Rhino.Geometry.Line = view.ActiveViewport.ClientToWorld(Loc)
             Dim MiddleCurrentPoint As New Point3d(Line.FromX, Line.FromY, 0)
-            Dim I As Rhino.Input.Custom.GetPointDrawEventArgs = TryCast(e, Rhino.Input.Custom.GetPointDrawEventArgs)
+            Dim DrawArgs As Rhino.Input.Custom.GetPointDrawEventArgs = TryCast(e, Rhino.Input.Custom.GetPointDrawEventArgs)
             ' we want to make sure the point is visible and not buried in the surface
-            I.Display.DepthMode = Rhino.Display.DepthMode.AlwaysInFront
+            DrawArgs.Display.DepthMode = Rhino.Display.DepthMode.AlwaysInFront
             ' All four sides are drawn at ptA.Z, while the diagonal runs to the centre point at Z
             ' 0.
             If _DisplayHelper = True Then
                 ' draw a line from ptA to the center of screen
-                I.Display.DrawLine(ptA, MiddleCurrentPoint, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(ptA, MiddleCurrentPoint, System.Drawing.Color.DarkRed)
                 ' dynamically draws the rectangle  that pose as a helper for the center point calculation
-                I.Display.DrawLine(New Point3d(MiddleCurrentPoint.X, ptA.Y, ptA.Z), New Point3d(ptA.X, MiddleCurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(ptA, New Point3d(MiddleCurrentPoint.X, ptA.Y, ptA.Z), System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(New Point3d(MiddleCurrentPoint.X, ptA.Y, ptA.Z), MiddleCurrentPoint, System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(MiddleCurrentPoint, New Point3d(ptA.X, MiddleCurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(New Point3d(ptA.X, MiddleCurrentPoint.Y, ptA.Z), ptA, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(New Point3d(MiddleCurrentPoint.X, ptA.Y, ptA.Z), New Point3d(ptA.X, MiddleCurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(ptA, New Point3d(MiddleCurrentPoint.X, ptA.Y, ptA.Z), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(New Point3d(MiddleCurrentPoint.X, ptA.Y, ptA.Z), MiddleCurrentPoint, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(MiddleCurrentPoint, New Point3d(ptA.X, MiddleCurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(New Point3d(ptA.X, MiddleCurrentPoint.Y, ptA.Z), ptA, System.Drawing.Color.DarkRed)
                 ' Draw a point in the middle of the line
                 Dim ln As New Rhino.Geometry.Line(ptA, MiddleCurrentPoint)
-                I.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
             Else
                 ' draw a line from ptA to the current point
-                I.Display.DrawLine(ptA, I.CurrentPoint, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(ptA, DrawArgs.CurrentPoint, System.Drawing.Color.DarkRed)
                 ' dynamically draws the rectangle  that pose as a helper for the center point calculation
-                I.Display.DrawLine(New Point3d(I.CurrentPoint.X, ptA.Y, ptA.Z), New Point3d(ptA.X, I.CurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(ptA, New Point3d(I.CurrentPoint.X, ptA.Y, ptA.Z), System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(New Point3d(I.CurrentPoint.X, ptA.Y, ptA.Z), I.CurrentPoint, System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(I.CurrentPoint, New Point3d(ptA.X, I.CurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
-                I.Display.DrawLine(New Point3d(ptA.X, I.CurrentPoint.Y, ptA.Z), ptA, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(New Point3d(DrawArgs.CurrentPoint.X, ptA.Y, ptA.Z), New Point3d(ptA.X, DrawArgs.CurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(ptA, New Point3d(DrawArgs.CurrentPoint.X, ptA.Y, ptA.Z), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(New Point3d(DrawArgs.CurrentPoint.X, ptA.Y, ptA.Z), DrawArgs.CurrentPoint, System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(DrawArgs.CurrentPoint, New Point3d(ptA.X, DrawArgs.CurrentPoint.Y, ptA.Z), System.Drawing.Color.DarkRed)
+                DrawArgs.Display.DrawLine(New Point3d(ptA.X, DrawArgs.CurrentPoint.Y, ptA.Z), ptA, System.Drawing.Color.DarkRed)
                 ' Draw a point in the middle of the line
-                Dim ln As New Rhino.Geometry.Line(ptA, I.CurrentPoint)
-                I.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
+                Dim ln As New Rhino.Geometry.Line(ptA, DrawArgs.CurrentPoint)
+                DrawArgs.Display.DrawPoint(ln.PointAt(0.5), System.Drawing.Color.DarkRed)
             End If
         End Sub
     End Class

@@ -39,8 +39,7 @@ Public Class LWS_AddMassPointCommand
     ''' </summary>
     Public Shared Function AddMassPoint(doc As RhinoDoc, mode As RunMode, LWS_Plugin As LightweightSurveyPlugIn, DisplayHelper As Boolean) As Result
         'Get the corresponding LWS layers (Add them if missing)
-        Dim LWS_AddMassPointLayerNames As String = "AddMassPoint()"
-        LWS_Common.SetLWSLayers(LWS_AddMassPointLayerNames, doc)
+        LWS_Common.SetLWSLayers("AddMassPoint()", doc)
 
         ' At least one registered deck is required; otherwise the command stops before any prompt.
         If LWS_DeckLayerData.GetDecks(doc).Count = 0 Then
@@ -49,13 +48,13 @@ Public Class LWS_AddMassPointCommand
         End If
 
         Dim loc As New Point3d
-        Dim RotAngle As Double = 0
-        Dim GUIRotAngle As Double = 0
+        Dim length1 As Double = 0
+        Dim length2 As Double = 0
 
 
         Dim CustomGetLocation As New LwsUtilities.CustomGet
 
-        Dim res = CustomGetLocation.CustomGetLocation(loc, RotAngle, GUIRotAngle, doc.ModelUnitSystem, DisplayHelper,LWS_Plugin)
+        Dim res = CustomGetLocation.CustomGetLocation(loc, length1, length2, doc.ModelUnitSystem, DisplayHelper,LWS_Plugin)
 
         ' A cancelled location pick ends the command with Nothing, not Cancel.
         If res <> Result.Success Then Return Commands.Result.[Nothing]
@@ -69,7 +68,7 @@ Public Class LWS_AddMassPointCommand
         ' The keyboard visibility is stored so the next form opens the same way.
         LWS_Plugin.Settings.SetBool("OptHideKeyBoard", MpForm.KeyBoardHidden)
 
-        Dim MPlayer As String = LWS_DeckLayerData.GetCurrentDeckLayerData(doc).MassPointLayerIndex(doc)
+        Dim MPlayer As Integer = LWS_DeckLayerData.GetCurrentDeckLayerData(doc).MassPointLayerIndex(doc)
 
         ' The Z value from the form replaces the picked Z.
         loc.Z = MpForm.EditedMassPointZLocation

@@ -12,7 +12,6 @@ Imports Newtonsoft.Json
 Imports System.IO
 
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
-#Disable Warning BC42105 ' Function doesn't return a value on all code paths
 Imports Rhino.Runtime.InProcess
 Imports BriveRo
 Imports Rhino.NodeInCode
@@ -118,8 +117,7 @@ Public Class LWS_CsvReport
     Protected Overrides Function RunTkCommand(doc As RhinoDoc, mode As RunMode) As Result
 
 
-        Dim LWS_VisualReport_LayerNames As String = "LWS_VisualReport"
-        LWS_Common.SetLWSLayers(LWS_VisualReport_LayerNames, doc)
+        LWS_Common.SetLWSLayers("LWS_VisualReport", doc)
 
 
         Dim data = DatasetConverters.DataSetToCsv(MassPointData.CreateDataReport(doc, True), ";")

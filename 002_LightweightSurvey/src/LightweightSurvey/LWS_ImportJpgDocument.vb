@@ -63,9 +63,9 @@ Public Class LWS_ImportJpgDocument
         ' PDF files are opened as a document instead; they get no scaling and no deck cutting.
         If My.Computer.FileSystem.GetFileInfo(filepath).Extension.ToLower = ".pdf" Then
 
-            Dim RestoreState As Boolean = False
+            Dim WasAlreadyOpen As Boolean = False
 
-            Dim doc1 = RhinoDoc.Open(filepath, RestoreState)
+            Dim doc1 = RhinoDoc.Open(filepath, WasAlreadyOpen)
             If IsNothing(doc1) Then
                 RhinoApp.WriteLine("LWS_ImportPictureDoc failed to import the selected pdf file. Try to save it as jpg.")
                 Return Commands.Result.Failure

@@ -34,8 +34,7 @@ Public Class LWS_RefreshCommand
     ''' panel. Feedback only controls the command-line messages.
     ''' </summary>
     Public Shared Function FixDocument(doc As RhinoDoc, Feedback As Boolean) As Result
-        Dim LWS_Refresh_LayerNames As String = "LWS_Refresh"
-        LWS_Common.SetLWSLayers(LWS_Refresh_LayerNames, doc)
+        LWS_Common.SetLWSLayers("LWS_Refresh", doc)
 
         Dim LWS_Plugin = DirectCast(PlugIn.Find(New Guid("d754b94b-d5b3-42dc-9a0a-de67bb76911d")), LightweightSurveyPlugIn)
 

@@ -28,8 +28,7 @@ Public Class LWS_RelocateDecksToOrigin
     ''' </summary>
     Public Shared Function RelocateDecksToOrigin(doc As RhinoDoc, Optional mode As RunMode = RunMode.Interactive) As Result
 
-        Dim LWS_Relocate_LayerNames As String = "LWS_RelocateDecksToOrigin"
-        LWS_Common.SetLWSLayers(LWS_Relocate_LayerNames, doc)
+        LWS_Common.SetLWSLayers("LWS_RelocateDecksToOrigin", doc)
 
         Dim MissingMP As New List(Of String)
 
