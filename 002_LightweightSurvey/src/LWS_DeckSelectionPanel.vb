@@ -37,7 +37,7 @@ Public Class LWS_DeckSelectionPanel
             Dim DeckData = LWS_DeckLayerData.GetDeckData(DeckLayer)
             ' The button text is the deck name and the click handler finds the layer by it, so
             ' deck names must be unique.
-            Dim NewMassPointButton As New Button With {
+            Dim DeckButton As New Button With {
                 .Text = DeckData.DeckName,
                 .Height = 40,
                 .Width = 150,
@@ -46,9 +46,9 @@ Public Class LWS_DeckSelectionPanel
                 .BackColor = Drawing.Color.LightBlue
             }
             ' Inside this loop at least one deck exists, so the current deck data is not Nothing.
-            If LWS_DeckLayerData.GetCurrentDeckLayerData(Doc).DeckName = DeckData.DeckName Then NewMassPointButton.BackColor = Color.LightGreen
-            FLP_DecksButtons.Controls.Add(NewMassPointButton)
-            AddHandler NewMassPointButton.Click, AddressOf AnyButton_Click
+            If LWS_DeckLayerData.GetCurrentDeckLayerData(Doc).DeckName = DeckData.DeckName Then DeckButton.BackColor = Color.LightGreen
+            FLP_DecksButtons.Controls.Add(DeckButton)
+            AddHandler DeckButton.Click, AddressOf AnyButton_Click
         Next
     End Sub
     Sub RefreshDisplayColor()

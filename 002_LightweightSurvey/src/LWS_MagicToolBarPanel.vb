@@ -88,10 +88,9 @@ Public Class LWS_MagicToolBarPanel
 
     Private ReadOnly Property LWS_Plugin As LightweightSurveyPlugIn
         Get
-            Dim RhPlugIn As Rhino.PlugIns.PlugIn = Rhino.PlugIns.PlugIn.Find(New Guid("d754b94b-d5b3-42dc-9a0a-de67bb76911d"))
             ' The GUID has to be this plug-in's own, because the result is converted to
             ' LightweightSurveyPlugIn without a check.
-            Return RhPlugIn
+            Return Rhino.PlugIns.PlugIn.Find(New Guid("d754b94b-d5b3-42dc-9a0a-de67bb76911d"))
         End Get
     End Property
 

@@ -20,7 +20,7 @@ Public Class LWS_SelectedMPPanel
 
     Public Sub UpdateDisplayFromMassPoint(MassPointObjects As List(Of Rhino.DocObjects.RhinoObject), doc As Rhino.RhinoDoc)
 
-        Dim Duration As DateTime = DateTime.Now
+        Dim StartTime As DateTime = DateTime.Now
         Rhino.RhinoApp.Write("Start Updating Main Panel...   ")
         ' A null or empty selection clears every field and returns before any timing is logged.
         If MassPointObjects Is Nothing OrElse MassPointObjects.Count = 0 Then
@@ -35,7 +35,7 @@ Public Class LWS_SelectedMPPanel
             DisplayUpdate(MassPointObjects(i), False, doc)
         Next
 
-        Rhino.RhinoApp.WriteLine("Finished. Duration: " & (DateTime.Now - Duration).TotalSeconds.ToString("0.000", Globalization.CultureInfo.InvariantCulture))
+        Rhino.RhinoApp.WriteLine("Finished. Duration: " & (DateTime.Now - StartTime).TotalSeconds.ToString("0.000", Globalization.CultureInfo.InvariantCulture))
 
     End Sub
 

@@ -45,24 +45,24 @@ Public Class WIN_ViewfinderForm
 
     Private Sub Form_Onpaint(sender As Object, e As EventArgs) Handles Me.Paint
         Dim p As New Pen(System.Drawing.Color.Blue, 3)
-        Dim points As Graphics = Me.CreateGraphics()
+        Dim g As Graphics = Me.CreateGraphics()
         ' Uses the same threshold of 5 as the pick button. Below it a small corner marker is
         ' drawn, otherwise a ZoneSize square outlining the drag area.
         If _zoneSize < 5 Then
-            points.DrawLine(p, 1, 1, 1, 20)
-            points.DrawLine(p, 1, 1, 20, 0) 'haut 
-            points.DrawLine(p, 1, 1, 25, 25) ' centre
+            g.DrawLine(p, 1, 1, 1, 20)
+            g.DrawLine(p, 1, 1, 20, 0) 'haut 
+            g.DrawLine(p, 1, 1, 25, 25) ' centre
         Else
-            points.DrawLine(p, 1, 1, 1, _zoneSize)
-            points.DrawLine(p, 1, 1, _zoneSize, 1) 'haut 
-            points.DrawLine(p, _zoneSize, _zoneSize, 1, _zoneSize) 'gauche - bas
-            points.DrawLine(p, _zoneSize, _zoneSize, _zoneSize, 1)
+            g.DrawLine(p, 1, 1, 1, _zoneSize)
+            g.DrawLine(p, 1, 1, _zoneSize, 1) 'haut 
+            g.DrawLine(p, _zoneSize, _zoneSize, 1, _zoneSize) 'gauche - bas
+            g.DrawLine(p, _zoneSize, _zoneSize, _zoneSize, 1)
 
         End If
 
 
         p.Dispose()
-        points.Dispose()
+        g.Dispose()
     End Sub
 
     Public ReadOnly Property ZoneSize As String
